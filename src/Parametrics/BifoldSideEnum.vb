@@ -1,0 +1,6 @@
+Namespace Parametrics
+    Public Enum BifoldSideEnum
+        Left
+        Right
+    End Enum
+End Namespace

@@ -1,0 +1,51 @@
+Imports System.Xml.Serialization
+
+Namespace Parametrics
+
+    Public Class CustomWindowDef
+        Public Property Cost As Double
+        ''' <summary>
+        ''' The Custom colour (when windows are created from the job...this contains the appropriately scaled tablet colour along with the others scaled the same ratio
+        ''' </summary>
+        ''' <value>Custom tablet colour in HEX format (#AB12CD)</value>
+        ''' <returns>Custom tablet colour in HEX format (#AB12CD)</returns>
+        Public Property CustomColour As String
+        ''' <summary>
+        ''' Not written to XML, so after loading this is Nothing and IsNew is False.
+        ''' </summary>
+        <XmlIgnoreAttribute()> Public Property ExistingWindowHash As String
+
+        Public Property HasDummyVents As Boolean
+        ''' <summary>
+        ''' Used to hide the glazing from the description - so it fits on one line
+        ''' </summary>
+        Public Property HideGlazingFromDescription As Boolean
+        Public Property Id As Guid
+        Public Property IsCostCalculated As Boolean
+        <XmlIgnoreAttribute()> Public Property IsNew As Boolean
+
+        Public Property Name As String
+
+        Public Property Tolerance As Double
+        Public Property UValue As Double
+
+        Public Property WindowDef As WindowDef
+        Public Property WindowMaterial As FrameMaterialEnum
+
+        ''' <summary>
+        ''' Parameterless constructor for XML loading. Id stays Guid.Empty until it is read from the
+        ''' file.
+        ''' </summary>
+        Public Sub New()
+        End Sub
+        ''' <summary>
+        ''' Each definition built this way gets a new unique Id. Other properties keep their type
+        ''' defaults.
+        ''' </summary>
+        Public Sub New(ByVal windowDef As WindowDef)
+            Me.Id = System.Guid.NewGuid
+            Me.WindowDef = windowDef
+        End Sub
+
+    End Class
+End Namespace
