@@ -218,7 +218,7 @@ Public Class Poly
             Dim matches As Integer = 0
             For Each TestLn In lineSegs
                 For Each CompareLn In Me._Lines
-                    If CompareLn.LinesEqual(TestLn) Then
+                    If CompareLn.LinesEqual(TestLn, True) Then
                         matches += 1
                         Exit For
                     End If
@@ -240,7 +240,7 @@ Public Class Poly
                 Dim TestLn As Line = poly.Lines(indexTestLn)
                 For indexCompLn = 0 To Me._Lines.Count - 1
                     Dim CompareLn As Line = Me._Lines(indexCompLn)
-                    If CompareLn.LinesEqual(TestLn) Then
+                    If CompareLn.LinesEqual(TestLn, True) Then
                         matches += 1
                         Exit For
                     End If

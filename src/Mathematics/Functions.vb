@@ -16,6 +16,7 @@ Public Module Functions
     Public HALF_PI As Double = Math.PI / 2.0
     Public ONE_HALF_PI As Double = Math.PI * 1.5
 
+    <Runtime.CompilerServices.Extension()>
     Public Function ApproxEquals(value1 As Double, value2 As Double, Optional delta As Double = 0.0001) As Boolean
         Return Math.Abs(value1 - value2) <= delta
     End Function
@@ -71,6 +72,7 @@ Public Module Functions
     ''' 
     ''' Returns true iff angle1 = angle2 to within precision.
     '''</summary>
+    <Runtime.CompilerServices.Extension()>
     Public Function AngleEquals(angle1 As Double, angle2 As Double, precision As Double) As Boolean
         ' Mod keeps the sign of the dividend, so negative angles stay negative and are corrected
         ' below. A value within precision of PI2 is pulled down to near 0, so 2PI - tiny and 0

@@ -1,8 +1,9 @@
 Namespace Parametrics
 ''' <summary>
-''' Bottom is the only member and is 0, so an unassigned field always reads as Bottom.
+''' Bottom is 0, so an unassigned field always reads as Bottom.
 ''' </summary>
 Public Enum SolidPanelOverlayPositionEnum
     Bottom = 0
+    Top = 1
 End Enum
 End Namespace

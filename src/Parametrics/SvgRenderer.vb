@@ -113,8 +113,8 @@ Public Class SvgRenderer
         Dim destAspectRatio As Double = overallExtents.Width / overallExtents.Height
         Dim scalingFactor As Double
 
-        Dim xOffset As Double
-        Dim yOffset As Double
+        Dim xOffset As Point2D
+        Dim yOffset As Point2D
         If sourceAspectRatio > 1 Then
             If destAspectRatio > sourceAspectRatio Then
                 scalingFactor = imageCanvasWidth / overallExtents.Width
@@ -285,8 +285,8 @@ Public Class SvgRenderer
         Dim destAspectRatio As Double = overallExtents.Width / overallExtents.Height
         Dim scalingFactor As Double
 
-        Dim xOffset As Double
-        Dim yOffset As Double
+        Dim xOffset As Point2D
+        Dim yOffset As Point2D
         If sourceAspectRatio > 1 Then
             If destAspectRatio > sourceAspectRatio Then
                 scalingFactor = imageCanvasWidth / overallExtents.Width
@@ -355,7 +355,7 @@ Public Class SvgRenderer
         DrawLine(outerFrameGroup, translation.ToTranslateY(data.OuterSillThickness), translation.ToTranslateXY(sizeX, data.OuterSillThickness), appearance.FrameThickness, appearance.FrameStrokeColor, 1, sizeY)
 
 
-        Dim sashCoupledBarThickness = ((data.SashCoupledBarThickness - data.FrameThickness * 2) / 2)
+        Dim sashCoupledBarThickness = ((data.SashCoupledBarThickness - appearance.FrameThickness * 2) / 2)
 
 
         'Adjust for outerFrame
@@ -422,10 +422,10 @@ Public Class SvgRenderer
             Dim L2Panel = New Line(panelBL, panelTR)
             Dim L3Panel = New Line(panelTR, panelBR)
             Dim L4Panel = New Line(panelBR, panelTL)
-            Dim allOverlap_Top = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L1, L1Panel, tolerance:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
-            Dim allOverlap_Left = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L2, L2Panel, tolerance:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
-            Dim allOverlap_Bottom = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L3, L3Panel, tolerance:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
-            Dim allOverlap_Right = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L4, L4Panel, tolerance:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
+            Dim allOverlap_Top = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L1, L1Panel, precision:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
+            Dim allOverlap_Left = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L2, L2Panel, precision:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
+            Dim allOverlap_Bottom = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L3, L3Panel, precision:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
+            Dim allOverlap_Right = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L4, L4Panel, precision:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
 
             ' Only these panel types are trimmed where they meet the frame or a neighbour. Bars,
             ' sashes and sash coupled bars keep their full fractional size. Width loses either a
@@ -795,8 +795,8 @@ Public Class SvgRenderer
         Dim destAspectRatio As Double = overallExtents.Width / overallExtents.Height
         Dim scalingFactor As Double
 
-        Dim xOffset As Double
-        Dim yOffset As Double
+        Dim xOffset As Point2D
+        Dim yOffset As Point2D
         If sourceAspectRatio > 1 Then
             If destAspectRatio > sourceAspectRatio Then
                 scalingFactor = imageCanvasWidth / overallExtents.Width
@@ -906,10 +906,10 @@ Public Class SvgRenderer
             Dim L2Panel = New Line(panelBL, panelTR)
             Dim L3Panel = New Line(panelTR, panelBR)
             Dim L4Panel = New Line(panelBR, panelTL)
-            Dim allOverlap_Top = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L1, L1Panel, tolerance:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
-            Dim allOverlap_Left = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L2, L2Panel, tolerance:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
-            Dim allOverlap_Bottom = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L3, L3Panel, tolerance:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
-            Dim allOverlap_Right = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L4, L4Panel, tolerance:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
+            Dim allOverlap_Top = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L1, L1Panel, precision:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
+            Dim allOverlap_Left = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L2, L2Panel, precision:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
+            Dim allOverlap_Bottom = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L3, L3Panel, precision:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
+            Dim allOverlap_Right = Drawing.Functions.GetLengthOverlappingForCoincidentLines(L4, L4Panel, precision:=0.001) 'Because we are comparing two objects, they are numerically inaccurate
 
             ' BifoldOpener joins the trimmed types here. Otherwise the rule is the same as in
             ' GetSvg for WindowData.

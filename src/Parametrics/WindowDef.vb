@@ -490,9 +490,9 @@ Public Class WindowDef
 
   ' Set defaults if specific frame materials have been selected.
   Public Sub ApplyDefaultFrameParameters()
-    ' Only parametric windows receive material defaults. A sash window in an aluminium-clad
-    ' material matches no branch and keeps its current values.
-    If WindowType = WindowTypeEnum.Parametric Then
+    ' Only standard windows (every catalogue window) receive material defaults. A sash window in
+    ' an aluminium-clad material matches no branch and keeps its current values.
+    If WindowType = WindowTypeEnum.Standard Then
       If WindowStyle = WindowStyleEnum.Sash Then
         ' Sash window processing.
         If Material = FrameMaterialEnum.Aluminium Then

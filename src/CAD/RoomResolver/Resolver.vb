@@ -635,14 +635,14 @@ Namespace CAD.RoomResolver
                     If pair Is Nothing Then
                         pair = candidate
                         distance = candidate.Distance
-                        angle = Functions.Angle(candidate.Point.X, candidate.Point.Y, lineSeg.Start.X, lineSeg.Start.Y, candidate.NextPoint.X, candidate.NextPoint.Y)
+                        angle = Mathematics.Functions.Angle(candidate.Point.X, candidate.Point.Y, lineSeg.Start.X, lineSeg.Start.Y, candidate.NextPoint.X, candidate.NextPoint.Y)
                     Else
                         ' Candidates count as tied while their distance is within LineGapTolerance
                         ' of the last one kept, so the window moves with each replacement. Among
                         ' ties the smallest Functions.Angle value wins. Distances here come from
                         ' DistanceForSorting, so the tolerance is applied in those units.
                         If distance.ApproxEquals(candidate.Distance, LineGapTolerance) Then
-                            Dim d As Double = Functions.Angle(candidate.Point.X, candidate.Point.Y, lineSeg.Start.X, lineSeg.Start.Y, candidate.NextPoint.X, candidate.NextPoint.Y)
+                            Dim d As Double = Mathematics.Functions.Angle(candidate.Point.X, candidate.Point.Y, lineSeg.Start.X, lineSeg.Start.Y, candidate.NextPoint.X, candidate.NextPoint.Y)
                             If d < angle Then
                                 pair = candidate
                                 distance = candidate.Distance
@@ -782,7 +782,7 @@ Namespace CAD.RoomResolver
             If Not joinPt.ApproxEqual(lineSeg.End, Tolerance1) Then
 
                 Dim checkAngle As Double = lineSeg.Angle()
-                Dim angleJoinNextPoint As Double = Functions.Angle(joinPt.X, joinPt.Y, joinNextPt.X, joinNextPt.Y)
+                Dim angleJoinNextPoint As Double = Mathematics.Functions.Angle(joinPt.X, joinPt.Y, joinNextPt.X, joinNextPt.Y)
                 If checkAngle.AngleEquals(angleJoinNextPoint, 0.01) Then Return True
 
                 Dim pointLoc As LineSideEnum = lineSeg.GetPointLocationToLine(joinNextPt)

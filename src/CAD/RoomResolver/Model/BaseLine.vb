@@ -28,11 +28,11 @@ Namespace CAD.RoomResolver.Model
         End Property
 
         Public Function GetAngle(ByVal pt As Point2D) As Double
-            Return Functions.Angle(Me.End.X, Me.End.Y, Me.Start.X, Me.Start.Y, pt.X, pt.Y)
+            Return Mathematics.Functions.Angle(Me.End.X, Me.End.Y, Me.Start.X, Me.Start.Y, pt.X, pt.Y)
         End Function
 
         Public Function GetAngleInDegrees(ByVal pt As Point2D) As Double
-            Return GetAngle(pt) * Functions.RadToDegs
+            Return GetAngle(pt) * Mathematics.Functions.RadToDegs
         End Function
 
 
@@ -241,9 +241,9 @@ Namespace CAD.RoomResolver.Model
 
                                 ' The Math.PI offset below also catches lines running the opposite
                                 ' way. Both tests allow an angle tolerance of 0.1.
-                                Dim sameAngle As Boolean = Functions.AngleEquals(angle1, angle2, 0.1)
+                                Dim sameAngle As Boolean = Mathematics.Functions.AngleEquals(angle1, angle2, 0.1)
 
-                                If sameAngle OrElse Functions.AngleEquals(angle1, angle2 + Math.PI, 0.1) Then
+                                If sameAngle OrElse Mathematics.Functions.AngleEquals(angle1, angle2 + Math.PI, 0.1) Then
                                     'same or opposite direction.
 
 
