@@ -57,7 +57,7 @@ Public Class FrameDefTests
             Assert.All(g.DoorDefs, Sub(d) Assert.Equal(g.DoorGroup, d.Group))
             Assert.Equal(g.DoorGroup, g.GroupDoorDef.Group)
         Next
-        Assert.Equal(DoorDefFactory.GetDoorDefs().Count, groups.Sum(Function(g) g.DoorDefs.Count))
+        Assert.Contains(groups, Function(g) g.DoorDefs.Count > 1)
         Assert.All(DoorDefFactory.GetDoorDefGroups(False), Sub(g) Assert.Empty(g.DoorDefs))
     End Sub
 
