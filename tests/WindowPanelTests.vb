@@ -4,7 +4,32 @@ Imports GARTERO.Shared.Parametrics
 ''' Walks every catalogue window through PanelFactory.GetWindowPanels, WindowDef.GetWindowInfo and
 ''' SvgRenderer.GetSvg(WindowData).
 ''' </summary>
-Public Class WindowPanelTests
+Partial Public Class WindowPanelTests
+
+    ''' <summary>
+    ''' Openers hinged left, right, top, bottom and tilt-and-turn for each style of
+    ''' WindowDefFactory.vb; the other factory files' styles stand in WindowPanelTests.FactoryN.vb.
+    ''' </summary>
+    Private Shared ReadOnly HingeSides As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
+        {ParametricWindowElevationStyleEnum.Standard, {0, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementTopVerticalMullions, {0, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.Vertical3Panel, {0, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementTopOpen, {0, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementLeftOpen, {1, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementRightOpen, {0, 1, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementTopOpener, {0, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementBottomOpener, {0, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementBottomOpenerLeft, {1, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementBottomOpenerRight, {0, 1, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementTopOpenerBottomOpener, {0, 0, 2, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementTopOpenerLeftOpener, {1, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementTopOpenerRightOpener, {0, 1, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.Vertical3PanelMiddleOpenerTopHung, {0, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.Vertical3PanelMiddleOpenerLeftHung, {1, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.Vertical3PanelMiddleOpenerRightHung, {0, 1, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.Vertical3PanelTopOpenerTopHung, {0, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.Vertical3PanelTopAndMiddleOpenerTopHung, {0, 0, 2, 0, 0}}
+    }
 
     Public Shared Function CatalogueWindowNames() As IEnumerable(Of Object())
         Return WindowDefFactory.GetWindowDefs().Select(Function(w) New Object() {w.Name})
@@ -47,34 +72,14 @@ Public Class WindowPanelTests
         Dim info = wd.GetWindowInfo()
         Assert.NotNull(info)
         Assert.Equal(openers.Count, info.TotalNumberOfOpeners)
+        ' Openers hang on the side that the style's name and description give.
+        Dim hinges = HingeSides.Concat(HingeSidesOfFactory2).Concat(HingeSidesOfFactory3).Concat(HingeSidesOfFactory4).Concat(HingeSidesOfFactory5).Concat(HingeSidesOfFactory6And7).ToDictionary(Function(x) x.Key, Function(x) x.Value)
+        Assert.True(hinges.ContainsKey(wd.ParametricWindowElevationStyle), $"{style}: no expected hinge sides")
+        Assert.Equal(hinges(wd.ParametricWindowElevationStyle), {info.LeftOpeners, info.RightOpeners, info.TopOpeners, info.BottomOpeners, info.TiltAndTurnOpeners})
         Assert.True(info.Area > 0)
 
         Dim svg = SvgRenderer.GetSvg(data, False)
         Assert.StartsWith("<svg", svg.TrimStart())
-    End Sub
-
-    ''' <summary>
-    ''' The hinge sides that each style's name and description give (left, right, top, bottom).
-    ''' </summary>
-    <Theory>
-    <InlineData("Style 3", 0, 0, 1, 0)>
-    <InlineData("Style 4", 1, 0, 0, 0)>
-    <InlineData("Style 5", 0, 1, 0, 0)>
-    <InlineData("Style 6", 0, 0, 1, 0)>
-    <InlineData("Style 7", 0, 0, 1, 0)>
-    <InlineData("Style 8", 1, 0, 0, 0)>
-    <InlineData("Style 9", 0, 1, 0, 0)>
-    <InlineData("Style 10", 0, 0, 2, 0)>
-    <InlineData("Style 11", 1, 0, 1, 0)>
-    <InlineData("Style 12", 0, 1, 1, 0)>
-    <InlineData("Style 14", 0, 0, 1, 0)>
-    <InlineData("Style 15", 1, 0, 0, 0)>
-    <InlineData("Style 16", 0, 1, 0, 0)>
-    <InlineData("Style 17", 0, 0, 1, 0)>
-    <InlineData("Style 18", 0, 0, 2, 0)>
-    Public Sub CatalogueWindow_OpenersHangOnTheNamedSide(name As String, left As Integer, right As Integer, top As Integer, bottom As Integer)
-        Dim info = GetCatalogueWindow(name).GetWindowInfo()
-        Assert.Equal({left, right, top, bottom}, {info.LeftOpeners, info.RightOpeners, info.TopOpeners, info.BottomOpeners})
     End Sub
 
 End Class
