@@ -48,7 +48,9 @@ Partial Public Class WindowPanelTests
         Dim style = wd.ParametricWindowElevationStyle.ToString()
 
         Dim openers = panels.Where(Function(p) p.PanelType = PanelTypeEnum.Opener).ToList()
-        Assert.True(wd.NumberOfOpenerPanesForSortingFiltering = openers.Count, $"{style}: {openers.Count} openers")
+        ' A Sash panel is no opener, but its upper and lower sash both count as openers for sorting.
+        Dim sashes = panels.Where(Function(p) p.PanelType = PanelTypeEnum.Sash).Count()
+        Assert.True(wd.NumberOfOpenerPanesForSortingFiltering = openers.Count + 2 * sashes, $"{style}: {openers.Count} openers, {sashes} sashes")
         Assert.All(openers, Sub(p) Assert.True(p.OpenerHingeOrientation.HasValue, $"{style}: opener without a hinge side"))
 
         ' The glazed panes (and the bars that couple sashes) cover the frame once, without overlap.

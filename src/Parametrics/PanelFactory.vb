@@ -149,6 +149,380 @@ Partial Public Class PanelFactory
       ' ---- separator: keep each factory file's styles in its own region ----
 
       #Region "Styles of WindowDefFactory.6.vb and WindowDefFactory.7.vb"
+      ' Three by three: LeftWidth and RightWidth are the side columns, TopHeight and BottomHeight
+      ' the top and bottom rows; the centre column and middle row take the rest. Panes run left to
+      ' right along the top row, then the middle row, then the bottom row.
+      Case ParametricWindowElevationStyleEnum.CasementNinePanes,
+           ParametricWindowElevationStyleEnum.CasementNinePanesTopCentreTopHung
+        Dim leftWidth As Double = windowData.LeftWidth / windowData.Width
+        Dim rightWidth As Double = windowData.RightWidth / windowData.Width
+        Dim topHeight As Double = windowData.TopHeight / windowData.Height
+        Dim bottomHeight As Double = windowData.BottomHeight / windowData.Height
+        Dim xEdges As Double() = {0, leftWidth, 1 - rightWidth, 1}
+        Dim yEdges As Double() = {1, 1 - topHeight, bottomHeight, 0}
+        For row As Integer = 0 To 2
+          For column As Integer = 0 To 2
+            panels.Add(New WindowPanel(PanelTypeEnum.Fixed, (xEdges(column) + xEdges(column + 1)) / 2, (yEdges(row) + yEdges(row + 1)) / 2, xEdges(column + 1) - xEdges(column), yEdges(row) - yEdges(row + 1)))
+          Next
+        Next
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementNinePanesTopCentreTopHung Then
+          panels(1).PanelType = PanelTypeEnum.Opener
+          panels(1).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+        End If
+
+      ' Two columns by three rows, all fixed: LeftWidth is the left column, TopHeight and
+      ' BottomHeight the top and bottom rows.
+      Case ParametricWindowElevationStyleEnum.CasementTwoHorizontalByThreeVerticalPanes
+        Dim leftWidth As Double = windowData.LeftWidth / windowData.Width
+        Dim topHeight As Double = windowData.TopHeight / windowData.Height
+        Dim bottomHeight As Double = windowData.BottomHeight / windowData.Height
+        Dim xEdges As Double() = {0, leftWidth, 1}
+        Dim yEdges As Double() = {1, 1 - topHeight, bottomHeight, 0}
+        For row As Integer = 0 To 2
+          For column As Integer = 0 To 1
+            panels.Add(New WindowPanel(PanelTypeEnum.Fixed, (xEdges(column) + xEdges(column + 1)) / 2, (yEdges(row) + yEdges(row + 1)) / 2, xEdges(column + 1) - xEdges(column), yEdges(row) - yEdges(row + 1)))
+          Next
+        Next
+
+      ' Four columns by two rows: LeftWidth and RightWidth are the outer columns, the two centre
+      ' columns share the rest, TopHeight is the top row. Panes run left to right along the top
+      ' row (0 to 3), then the bottom row (4 to 7).
+      Case ParametricWindowElevationStyleEnum.CasementEightPanesLeftOpenersTopHungCentreRightOpenersTopHung,
+           ParametricWindowElevationStyleEnum.CasementEightPanesCentreTopLeftOpenerTopHung,
+           ParametricWindowElevationStyleEnum.CasementEightPanesCentreTopOpenersTopHung
+        Dim leftWidth As Double = windowData.LeftWidth / windowData.Width
+        Dim rightWidth As Double = windowData.RightWidth / windowData.Width
+        Dim centreWidth As Double = (1 - leftWidth - rightWidth) / 2
+        Dim topHeight As Double = windowData.TopHeight / windowData.Height
+        Dim xEdges As Double() = {0, leftWidth, leftWidth + centreWidth, 1 - rightWidth, 1}
+        Dim yEdges As Double() = {1, 1 - topHeight, 0}
+        For row As Integer = 0 To 1
+          For column As Integer = 0 To 3
+            panels.Add(New WindowPanel(PanelTypeEnum.Fixed, (xEdges(column) + xEdges(column + 1)) / 2, (yEdges(row) + yEdges(row + 1)) / 2, xEdges(column + 1) - xEdges(column), yEdges(row) - yEdges(row + 1)))
+          Next
+        Next
+        Dim openers As Integer() = {}
+        Select Case windowData.ParametricElevationStyle.Value
+          Case ParametricWindowElevationStyleEnum.CasementEightPanesLeftOpenersTopHungCentreRightOpenersTopHung
+            openers = {0, 4, 2, 6}
+          Case ParametricWindowElevationStyleEnum.CasementEightPanesCentreTopLeftOpenerTopHung
+            openers = {1}
+          Case ParametricWindowElevationStyleEnum.CasementEightPanesCentreTopOpenersTopHung
+            openers = {1, 2}
+        End Select
+        For Each i As Integer In openers
+          panels(i).PanelType = PanelTypeEnum.Opener
+          panels(i).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+        Next
+
+      ' Two by two, top hung openers: OpenerWidth is the width of the opener column (the left one
+      ' where both columns open), OpenerHeight the top row.
+      Case ParametricWindowElevationStyleEnum.CasementQuadOpenersTopHung,
+           ParametricWindowElevationStyleEnum.CasementQuadLeftTopHungOpeners,
+           ParametricWindowElevationStyleEnum.CasementQuadRightTopHungOpeners
+        Dim openerWidth As Double = windowData.OpenerWidth / windowData.Width
+        Dim leftWidth As Double = openerWidth
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementQuadRightTopHungOpeners Then leftWidth = 1 - openerWidth
+        Dim topHeight As Double = windowData.OpenerHeight / windowData.Height
+        Dim bottomHeight As Double = 1 - topHeight
+        Dim rightWidth As Double = 1 - leftWidth
+        Dim leftType As PanelTypeEnum = PanelTypeEnum.Opener
+        Dim rightType As PanelTypeEnum = PanelTypeEnum.Opener
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementQuadLeftTopHungOpeners Then rightType = PanelTypeEnum.Fixed
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementQuadRightTopHungOpeners Then leftType = PanelTypeEnum.Fixed
+        panels.Add(New WindowPanel(leftType, leftWidth / 2, 1 - (topHeight / 2), leftWidth, topHeight))
+        panels.Add(New WindowPanel(leftType, leftWidth / 2, bottomHeight / 2, leftWidth, bottomHeight))
+        panels.Add(New WindowPanel(rightType, 1 - (rightWidth / 2), 1 - (topHeight / 2), rightWidth, topHeight))
+        panels.Add(New WindowPanel(rightType, 1 - (rightWidth / 2), bottomHeight / 2, rightWidth, bottomHeight))
+        For Each panel As WindowPanel In panels
+          If panel.PanelType = PanelTypeEnum.Opener Then panel.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+        Next
+
+      ' Three columns by two rows: LeftWidth and RightWidth are the side columns. The side columns
+      ' split at TopHeight (the side top height), the centre column at MiddleHeight (the centre
+      ' top height). Panes 0 to 2 are the top row, 3 to 5 the bottom row.
+      Case ParametricWindowElevationStyleEnum.CasementSixPanesTopHungOpeners,
+           ParametricWindowElevationStyleEnum.CasementSixPanesCentreOpenersTopHung
+        Dim leftWidth As Double = windowData.LeftWidth / windowData.Width
+        Dim rightWidth As Double = windowData.RightWidth / windowData.Width
+        Dim sideTopHeight As Double = windowData.TopHeight / windowData.Height
+        Dim centreTopHeight As Double = windowData.MiddleHeight / windowData.Height
+        Dim xEdges As Double() = {0, leftWidth, 1 - rightWidth, 1}
+        Dim topHeights As Double() = {sideTopHeight, centreTopHeight, sideTopHeight}
+        For column As Integer = 0 To 2
+          panels.Add(New WindowPanel(PanelTypeEnum.Fixed, (xEdges(column) + xEdges(column + 1)) / 2, 1 - (topHeights(column) / 2), xEdges(column + 1) - xEdges(column), topHeights(column)))
+        Next
+        For column As Integer = 0 To 2
+          panels.Add(New WindowPanel(PanelTypeEnum.Fixed, (xEdges(column) + xEdges(column + 1)) / 2, (1 - topHeights(column)) / 2, xEdges(column + 1) - xEdges(column), 1 - topHeights(column)))
+        Next
+        For i As Integer = 0 To 5
+          If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementSixPanesTopHungOpeners OrElse i = 1 OrElse i = 4 Then
+            panels(i).PanelType = PanelTypeEnum.Opener
+            panels(i).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          End If
+        Next
+
+      ' Four columns: LeftWidth and RightWidth are the outer fixed lights, the two centre side hung
+      ' openers share the rest and hang on their outer sides.
+      Case ParametricWindowElevationStyleEnum.CasementFourHorizontalPanesCentreOpeners
+        Dim leftWidth As Double = windowData.LeftWidth / windowData.Width
+        Dim rightWidth As Double = windowData.RightWidth / windowData.Width
+        Dim centreWidth As Double = (1 - leftWidth - rightWidth) / 2
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, leftWidth / 2, 0.5, leftWidth, 1))
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, leftWidth + (centreWidth / 2), 0.5, centreWidth, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left})
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, 1 - rightWidth - (centreWidth / 2), 0.5, centreWidth, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right})
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 0.5, rightWidth, 1))
+
+      ' Three side hung openers: LeftWidth and RightWidth are the outer columns, the centre one
+      ' takes the rest.
+      Case ParametricWindowElevationStyleEnum.CasementThreeOpenersLeftLeftRightHung,
+           ParametricWindowElevationStyleEnum.CasementThreeOpenersLeftRightRightHung
+        Dim leftWidth As Double = windowData.LeftWidth / windowData.Width
+        Dim rightWidth As Double = windowData.RightWidth / windowData.Width
+        Dim centreWidth As Double = 1 - leftWidth - rightWidth
+        Dim centreHinge As OpenerHingeOrientationEnum = OpenerHingeOrientationEnum.Left
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementThreeOpenersLeftRightRightHung Then centreHinge = OpenerHingeOrientationEnum.Right
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, leftWidth / 2, 0.5, leftWidth, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left})
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, leftWidth + (centreWidth / 2), 0.5, centreWidth, 1) With {.OpenerHingeOrientation = centreHinge})
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, 1 - (rightWidth / 2), 0.5, rightWidth, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right})
+
+      ' Top over fixed next to a full height side hung opener with a horizontal bar in line with
+      ' the transom. OpenerWidth is the side opener's column, OpenerHeight the top opener's row.
+      Case ParametricWindowElevationStyleEnum.CasementRightOpenerWithHorizontralBarTopOpenerLeft,
+           ParametricWindowElevationStyleEnum.CasementLeftOpenerWithHorizontralBarTopOpenerRight
+        Dim sideWidth As Double = windowData.OpenerWidth / windowData.Width
+        Dim topWidth As Double = 1 - sideWidth
+        Dim topHeight As Double = windowData.OpenerHeight / windowData.Height
+        Dim bottomHeight As Double = 1 - topHeight
+        Dim sideX As Double = 1 - sideWidth
+        Dim topX As Double = 0
+        Dim sideHinge As OpenerHingeOrientationEnum = OpenerHingeOrientationEnum.Right
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementLeftOpenerWithHorizontralBarTopOpenerRight Then
+          sideX = 0
+          topX = sideWidth
+          sideHinge = OpenerHingeOrientationEnum.Left
+        End If
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, topX + (topWidth / 2), 1 - (topHeight / 2), topWidth, topHeight) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up})
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, topX + (topWidth / 2), bottomHeight / 2, topWidth, bottomHeight))
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, sideX + (sideWidth / 2), 0.5, sideWidth, 1) With {.OpenerHingeOrientation = sideHinge})
+        panels.Add(New WindowPanel(PanelTypeEnum.HBar, sideX, bottomHeight, sideWidth, 1, windowData.BarThickness))
+
+      ' Side hung openers (OpenerWidth each) either side of a top hung opener (OpenerHeight) over
+      ' fixed, with a horizontal bar in each side opener in line with the transom.
+      Case ParametricWindowElevationStyleEnum.CasementTopAndSideOpenersWithHorizontalBars
+        Dim sideWidth As Double = windowData.OpenerWidth / windowData.Width
+        Dim centreWidth As Double = 1 - (2 * sideWidth)
+        Dim topHeight As Double = windowData.OpenerHeight / windowData.Height
+        Dim bottomHeight As Double = 1 - topHeight
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, sideWidth / 2, 0.5, sideWidth, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left})
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, 0.5, 1 - (topHeight / 2), centreWidth, topHeight) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up})
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 0.5, bottomHeight / 2, centreWidth, bottomHeight))
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, 1 - (sideWidth / 2), 0.5, sideWidth, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right})
+        panels.Add(New WindowPanel(PanelTypeEnum.HBar, 0, bottomHeight, sideWidth, 1, windowData.BarThickness))
+        panels.Add(New WindowPanel(PanelTypeEnum.HBar, 1 - sideWidth, bottomHeight, sideWidth, 1, windowData.BarThickness))
+
+      ' A fixed light next to a side hung opener (OpenerWidth), a horizontal bar across the middle
+      ' of each.
+      Case ParametricWindowElevationStyleEnum.CasementWithHorizontalBarsLeftFixedAndRightOpener,
+           ParametricWindowElevationStyleEnum.CasementWithHorizontalBarsRightFixedAndLeftOpener
+        Dim openerWidth As Double = windowData.OpenerWidth / windowData.Width
+        Dim fixedWidth As Double = 1 - openerWidth
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementWithHorizontalBarsLeftFixedAndRightOpener Then
+          panels.Add(New WindowPanel(PanelTypeEnum.Fixed, fixedWidth / 2, 0.5, fixedWidth, 1))
+          panels.Add(New WindowPanel(PanelTypeEnum.Opener, 1 - (openerWidth / 2), 0.5, openerWidth, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right})
+          panels.Add(New WindowPanel(PanelTypeEnum.HBar, 0, 0.5, fixedWidth, 1, windowData.BarThickness))
+          panels.Add(New WindowPanel(PanelTypeEnum.HBar, fixedWidth, 0.5, openerWidth, 1, windowData.BarThickness))
+        Else
+          panels.Add(New WindowPanel(PanelTypeEnum.Opener, openerWidth / 2, 0.5, openerWidth, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left})
+          panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 1 - (fixedWidth / 2), 0.5, fixedWidth, 1))
+          panels.Add(New WindowPanel(PanelTypeEnum.HBar, 0, 0.5, openerWidth, 1, windowData.BarThickness))
+          panels.Add(New WindowPanel(PanelTypeEnum.HBar, openerWidth, 0.5, fixedWidth, 1, windowData.BarThickness))
+        End If
+
+      Case ParametricWindowElevationStyleEnum.CasementRightOpenHorizontalBar ' Right hand side opener with horizontal bar
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, 0.5, 0.5, 1, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right})
+        panels.Add(New WindowPanel(PanelTypeEnum.HBar, 0, 0.5, 1, 1, windowData.BarThickness))
+
+      Case ParametricWindowElevationStyleEnum.CasementLeftOpenHorizontalBar ' Left hand side opener with horizontal bar
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, 0.5, 0.5, 1, 1) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left})
+        panels.Add(New WindowPanel(PanelTypeEnum.HBar, 0, 0.5, 1, 1, windowData.BarThickness))
+
+      ' Top hung over two fixed lights (rows as in Vertical3Panel), a vertical bar down the middle
+      ' of the top opener.
+      Case ParametricWindowElevationStyleEnum.Vertical3PanelTopOpenerTopHungWithVerticalBar
+        Dim topHeight As Double = windowData.TopHeight / windowData.Height
+        Dim middleHeight As Double = windowData.MiddleHeight / windowData.Height
+        Dim bottomHeight As Double = 1 - topHeight - middleHeight
+        panels.Add(New WindowPanel(PanelTypeEnum.Opener, 0.5, 1 - (topHeight / 2), 1, topHeight) With {.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up})
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 0.5, bottomHeight + (middleHeight / 2), 1, middleHeight))
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 0.5, bottomHeight / 2, 1, bottomHeight))
+        panels.Add(New WindowPanel(PanelTypeEnum.VBar, 0.5, 1 - topHeight, 1, topHeight, windowData.BarThickness))
+
+      ' Full height side columns, three equal centre columns of a top row over a bottom row.
+      ' OpenerWidth is each side column, except in the fixed eight pane style, which labels it
+      ' "Top Panes Width": there it is each centre column. OpenerHeight or TopHeight is the top
+      ' row. Panes: left side, right side, the three top centre panes, then the three bottom ones.
+      Case ParametricWindowElevationStyleEnum.CasementSideOpenersWithThreeHorizontalDoublePanesWithTopOpeners,
+           ParametricWindowElevationStyleEnum.CasementEightPanesWithSingleSidePanesAndThreeHorizontalDoubleCentrePanesWithTopPanes
+        Dim sideWidth As Double = windowData.OpenerWidth / windowData.Width
+        Dim topHeight As Double = windowData.OpenerHeight / windowData.Height
+        Dim openers As Boolean = True
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementEightPanesWithSingleSidePanesAndThreeHorizontalDoubleCentrePanesWithTopPanes Then
+          sideWidth = (1 - (3 * windowData.OpenerWidth / windowData.Width)) / 2
+          topHeight = windowData.TopHeight / windowData.Height
+          openers = False
+        End If
+        Dim centreWidth As Double = (1 - (2 * sideWidth)) / 3
+        Dim bottomHeight As Double = 1 - topHeight
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, sideWidth / 2, 0.5, sideWidth, 1))
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 1 - (sideWidth / 2), 0.5, sideWidth, 1))
+        For column As Integer = 0 To 2
+          panels.Add(New WindowPanel(PanelTypeEnum.Fixed, sideWidth + ((column + 0.5) * centreWidth), 1 - (topHeight / 2), centreWidth, topHeight))
+        Next
+        For column As Integer = 0 To 2
+          panels.Add(New WindowPanel(PanelTypeEnum.Fixed, sideWidth + ((column + 0.5) * centreWidth), bottomHeight / 2, centreWidth, bottomHeight))
+        Next
+        If openers Then
+          panels(0).OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+          panels(1).OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+          For i As Integer = 2 To 4
+            panels(i).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          Next
+          For i As Integer = 0 To 4
+            panels(i).PanelType = PanelTypeEnum.Opener
+          Next
+        End If
+
+      ' Full height side columns (OpenerWidth each), three equal top centre panes (OpenerHeight or
+      ' TopHeight high) over one bottom centre pane. Panes: left side, right side, the three top
+      ' centre panes, the bottom centre pane.
+      Case ParametricWindowElevationStyleEnum.CasementTripleTopAndSideOpeners,
+           ParametricWindowElevationStyleEnum.CasementSixPanesWithSingleSidePanesAndThreeCentreTopPanes
+        Dim sideWidth As Double = windowData.OpenerWidth / windowData.Width
+        Dim topHeight As Double = windowData.OpenerHeight / windowData.Height
+        Dim openers As Boolean = True
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementSixPanesWithSingleSidePanesAndThreeCentreTopPanes Then
+          topHeight = windowData.TopHeight / windowData.Height
+          openers = False
+        End If
+        Dim centreWidth As Double = 1 - (2 * sideWidth)
+        Dim bottomHeight As Double = 1 - topHeight
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, sideWidth / 2, 0.5, sideWidth, 1))
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 1 - (sideWidth / 2), 0.5, sideWidth, 1))
+        For column As Integer = 0 To 2
+          panels.Add(New WindowPanel(PanelTypeEnum.Fixed, sideWidth + ((column + 0.5) * centreWidth / 3), 1 - (topHeight / 2), centreWidth / 3, topHeight))
+        Next
+        panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 0.5, bottomHeight / 2, centreWidth, bottomHeight))
+        If openers Then
+          panels(0).OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+          panels(1).OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+          For i As Integer = 2 To 4
+            panels(i).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          Next
+          For i As Integer = 0 To 4
+            panels(i).PanelType = PanelTypeEnum.Opener
+          Next
+        End If
+
+      ' One sash window: a Sash panel (SvgRenderer draws its upper and lower sash, the upper one
+      ' SashRatio of the height) and its glazing bars. Bar positions are fractions of the sash
+      ' area; the meeting rail is at 1 - SashRatio. The splits are the upper sash's share of the
+      ' height; marginal bars stand in from the sides by a fixed share of the width, and from the
+      ' top by the same distance.
+      Case ParametricWindowElevationStyleEnum.Sash,
+           ParametricWindowElevationStyleEnum.SashHalfCentreBar,
+           ParametricWindowElevationStyleEnum.SashCentreBar,
+           ParametricWindowElevationStyleEnum.SashAsymmetric,
+           ParametricWindowElevationStyleEnum.SashThreeLight,
+           ParametricWindowElevationStyleEnum.SashMarginal3Light,
+           ParametricWindowElevationStyleEnum.SashMarginalBorder,
+           ParametricWindowElevationStyleEnum.SashFullGeorgian,
+           ParametricWindowElevationStyleEnum.SashHalfGeorgian,
+           ParametricWindowElevationStyleEnum.SashGeorgianVariant,
+           ParametricWindowElevationStyleEnum.SashTwoFifthsTHSSplit,
+           ParametricWindowElevationStyleEnum.SashOneThirdRDSplit,
+           ParametricWindowElevationStyleEnum.SashOneThirdSplitNoBars
+        Dim sashRatio As Double = 0.5
+        Select Case windowData.ParametricElevationStyle.Value
+          Case ParametricWindowElevationStyleEnum.SashTwoFifthsTHSSplit
+            sashRatio = 2 / 5
+          Case ParametricWindowElevationStyleEnum.SashOneThirdRDSplit, ParametricWindowElevationStyleEnum.SashOneThirdSplitNoBars
+            sashRatio = 1 / 3
+        End Select
+        panels.Add(New WindowPanel(PanelTypeEnum.Sash, 0.5, 0.5, 1, 1) With {.SashRatio = sashRatio})
+        Dim meetingRail As Double = 1 - sashRatio
+        ' Vertical bars of the upper sash and of the lower sash, as fractions of the width, and
+        ' whether each sash has a horizontal bar across its middle.
+        Dim upperBars As Double() = {}
+        Dim lowerBars As Double() = {}
+        Dim upperHBar As Boolean = False
+        Dim lowerHBar As Boolean = False
+        Const margin As Double = 0.15
+        Select Case windowData.ParametricElevationStyle.Value
+          Case ParametricWindowElevationStyleEnum.SashHalfCentreBar ' Centre bar in the upper sash
+            upperBars = {0.5}
+          Case ParametricWindowElevationStyleEnum.SashCentreBar ' Centre bar in both sashes
+            upperBars = {0.5}
+            lowerBars = {0.5}
+          Case ParametricWindowElevationStyleEnum.SashAsymmetric ' Three lights over two
+            upperBars = {1 / 3, 2 / 3}
+            lowerBars = {0.5}
+          Case ParametricWindowElevationStyleEnum.SashThreeLight ' Three lights over three
+            upperBars = {1 / 3, 2 / 3}
+            lowerBars = {1 / 3, 2 / 3}
+          Case ParametricWindowElevationStyleEnum.SashMarginal3Light ' Narrow side lights in the upper sash
+            upperBars = {margin, 1 - margin}
+          Case ParametricWindowElevationStyleEnum.SashMarginalBorder ' Narrow side and top lights in the upper sash
+            upperBars = {margin, 1 - margin}
+            panels.Add(New WindowPanel(PanelTypeEnum.HBar, 0, 1 - (margin * windowData.Width / windowData.Height), 1, 1, windowData.BarThickness))
+          Case ParametricWindowElevationStyleEnum.SashFullGeorgian ' Six over six
+            upperBars = {1 / 3, 2 / 3}
+            lowerBars = {1 / 3, 2 / 3}
+            upperHBar = True
+            lowerHBar = True
+          Case ParametricWindowElevationStyleEnum.SashHalfGeorgian ' Six over one
+            upperBars = {1 / 3, 2 / 3}
+            upperHBar = True
+          Case ParametricWindowElevationStyleEnum.SashGeorgianVariant ' Four over four
+            upperBars = {0.5}
+            lowerBars = {0.5}
+            upperHBar = True
+            lowerHBar = True
+        End Select
+        For Each x As Double In upperBars
+          panels.Add(New WindowPanel(PanelTypeEnum.VBar, x, meetingRail, 1, sashRatio, windowData.BarThickness))
+        Next
+        For Each x As Double In lowerBars
+          panels.Add(New WindowPanel(PanelTypeEnum.VBar, x, 0, 1, meetingRail, windowData.BarThickness))
+        Next
+        If upperHBar Then panels.Add(New WindowPanel(PanelTypeEnum.HBar, 0, 1 - (sashRatio / 2), 1, 1, windowData.BarThickness))
+        If lowerHBar Then panels.Add(New WindowPanel(PanelTypeEnum.HBar, 0, meetingRail / 2, 1, 1, windowData.BarThickness))
+
+      ' Coupled sash windows: sashes side by side, a SashCoupledBar SashCoupledBarThickness wide
+      ' between each pair. Two sashes share the width left by the bar; of three, the centre one is
+      ' CentreWidth (WindowDef takes both bars off before its ThirdWidth) and the outer two share
+      ' the rest.
+      Case ParametricWindowElevationStyleEnum.SashTwoPaneCoupled,
+           ParametricWindowElevationStyleEnum.SashThreePaneCoupled
+        Dim barWidth As Double = windowData.SashCoupledBarThickness / windowData.Width
+        Dim sashWidths As Double()
+        If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.SashTwoPaneCoupled Then
+          Dim sashWidth As Double = (1 - barWidth) / 2
+          sashWidths = {sashWidth, sashWidth}
+        Else
+          Dim centreWidth As Double = windowData.CentreWidth / windowData.Width
+          Dim sideWidth As Double = (1 - (2 * barWidth) - centreWidth) / 2
+          sashWidths = {sideWidth, centreWidth, sideWidth}
+        End If
+        Dim x As Double = 0
+        For i As Integer = 0 To sashWidths.Length - 1
+          If i > 0 Then
+            panels.Add(New WindowPanel(PanelTypeEnum.SashCoupledBar, x + (barWidth / 2), 0.5, barWidth, 1))
+            x += barWidth
+          End If
+          panels.Add(New WindowPanel(PanelTypeEnum.Sash, x + (sashWidths(i) / 2), 0.5, sashWidths(i), 1))
+          x += sashWidths(i)
+        Next
       #End Region
 
       Case Else
