@@ -1469,9 +1469,9 @@ Public Class WindowDef
       Case ParametricWindowElevationStyleEnum.SashThreeLight
         Return 2
       Case ParametricWindowElevationStyleEnum.SashThreePaneCoupled
-        Return 2
-      Case ParametricWindowElevationStyleEnum.SashTwoFifthsTHSSplit
         Return 6
+      Case ParametricWindowElevationStyleEnum.SashTwoFifthsTHSSplit
+        Return 2
       Case ParametricWindowElevationStyleEnum.SashTwoPaneCoupled
         Return 4
       Case ParametricWindowElevationStyleEnum.Standard
