@@ -7,6 +7,34 @@ Partial Public Class WindowPanelTests
     ''' WindowDefFactory.3.vb.
     ''' </summary>
     Private Shared ReadOnly HingeSidesOfFactory3 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
+        {ParametricWindowElevationStyleEnum.Casement2TopOpenersTopHungTwoFixedLower, {0, 0, 2, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementQuadTopLeftTopHungOpenerBottomLeftLeftHungOpener, {1, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementQuadTopRightTopHungOpenerBottomRightRightHungOpener, {0, 1, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementQuadTopRightTopHungOpenerBottomLeftLeftHungOpener, {1, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementQuadTopLeftTopHungOpenerBottomRightRightHungOpener, {0, 1, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementQuadTopOpenersTopHungBottomOpeners, {1, 1, 2, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementFivePanelLargeCentrePane, {0, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanes, {0, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementSixPanes, {0, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesCentreOpenerTopHung, {0, 0, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesCentreOpenerLeftHung, {1, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesCentreOpenerRightHung, {0, 1, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesSideOpenersTopHung, {0, 0, 2, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesSideOpeners, {1, 1, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesOpenersTopHung, {0, 0, 3, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementTopAndSideOpenersTopHung, {0, 0, 3, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementFourPanesWithSingleSidePanes, {0, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementTopAndSideOpeners, {1, 1, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementSixPanesLowerSideOpenersCentreTopOpener, {1, 1, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementSixPanesUpperSideOpeners, {1, 1, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementFivePanelLargeCentrePaneLowerSideOpeners, {1, 1, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementSixPanesUpperSideOpenersCentreTopOpener, {1, 1, 1, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementFivePanelLargeCentrePaneSideOpenersTopHung, {0, 0, 4, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementFivePanelLargeCentrePaneSideOpenersUpperTopHung, {1, 1, 2, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalTopPanesSideOpenersOneLowerPane, {1, 1, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementFourPanesWithThreeTopPanes, {0, 0, 0, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementThreeHorizontalTopPanesTopHungOneLowerPane, {0, 0, 3, 0, 0}},
+        {ParametricWindowElevationStyleEnum.CasementLargeSidePanelsCentrePaneWithTopOpener, {0, 0, 1, 0, 0}}
     }
 
 End Class
