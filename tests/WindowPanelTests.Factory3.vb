@@ -37,4 +37,21 @@ Partial Public Class WindowPanelTests
         {ParametricWindowElevationStyleEnum.CasementLargeSidePanelsCentrePaneWithTopOpener, {0, 0, 1, 0, 0}}
     }
 
+    ''' <summary>
+    ''' Six pane styles: TopHeight (side top height) splits the side columns, MiddleHeight (centre
+    ''' top height) the centre column.
+    ''' </summary>
+    <Fact>
+    Public Sub SixPanes_CentreColumnSplitsAtTheCentreTopHeight()
+        Dim wd = WindowDefFactory.GetWindowDefs().First(Function(w) w.ParametricWindowElevationStyle = ParametricWindowElevationStyleEnum.CasementSixPanesLowerSideOpenersCentreTopOpener)
+        wd.TransomHeightCalculationMode = TransomHeightCalculationModeEnum.FromParameter
+        wd.Height.Value = 1500
+        wd.TopHeight.Value = 500
+        wd.MiddleHeight.Value = 900
+        Dim panels = PanelFactory.GetWindowPanels(wd.GetWindowData())
+        Dim centreTop = panels.Single(Function(p) p.OpenerHingeOrientation.Equals(OpenerHingeOrientationEnum.Up))
+        Dim lowerLeft = panels.Single(Function(p) p.OpenerHingeOrientation.Equals(OpenerHingeOrientationEnum.Left))
+        Assert.Equal({0.6, 0.7, 0.666667, 0.333333}, {centreTop.YSize, centreTop.YPos, lowerLeft.YSize, lowerLeft.YPos}.Select(Function(x) Math.Round(x, 6)))
+    End Sub
+
 End Class
