@@ -251,15 +251,16 @@ Namespace Parametrics
         ''' <summary>
         ''' DefaultMaterial reads DoorStyle, so DoorStyle must be assigned before the Material
         ''' assignment at the end. Reordering would pick the material from the previous or default
-        ''' style. ToArray throws ArgumentNullException when either supported list is Nothing.
+        ''' style. A supported list that is Nothing (as on a def read back from storage) stays
+        ''' Nothing.
         ''' </summary>
         Public Sub New(name As String, doorStyle As DoorStyleEnum, doorType As DoorTypeEnum, parametricDoorElevationStyle As ParametricDoorElevationStyleEnum, width As DoubleParameter, height As DoubleParameter, group As DoorGroupEnum, supportedDoorMaterials As IEnumerable(Of FrameMaterialEnum), supportedGlazing As IEnumerable(Of GlazingTypeEnum), leftPanes As Integer, rightPanes As Integer)
             Me.Name = name
             Me.DoorType = doorType
             Me.DoorStyle = doorStyle
             Me.ParametricDoorElevationStyle = parametricDoorElevationStyle
-            Me.SupportedMaterials = supportedDoorMaterials.ToArray()
-            Me.SupportedGlazing = supportedGlazing.ToArray()
+            Me.SupportedMaterials = supportedDoorMaterials?.ToArray()
+            Me.SupportedGlazing = supportedGlazing?.ToArray()
             Me.Width = width
             Me.Group = group
             Me.Height = height

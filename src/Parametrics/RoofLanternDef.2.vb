@@ -30,8 +30,8 @@ Namespace Parametrics
 			End If
 			Dim lDefs As New List(Of RoofLanternDefGroup)
 			' The archetype takes CrystalStyle1 with a 1500 x 3000 default and its own library id,
-			' which is separate from Style 1's.
-			Dim lStdGroup As New RoofLanternDefGroup(RoofLanternDef.RoofLanternGroupEnum.Standard, InitStandardRoofLantern(RoofLanternDef.RoofLanternTypeEnum.CrystalStyle1, 1500, 3000, New Guid("dcef09a1-ae45-47d8-80f8-d1732cf28235"), lStdRoofLanternDefs), lStdRoofLanternDefs, "Roof Lanterns")
+			' which is separate from Style 1's. Its limits always come from the full catalogue.
+			Dim lStdGroup As New RoofLanternDefGroup(RoofLanternDef.RoofLanternGroupEnum.Standard, InitStandardRoofLantern(RoofLanternDef.RoofLanternTypeEnum.CrystalStyle1, 1500, 3000, New Guid("dcef09a1-ae45-47d8-80f8-d1732cf28235"), RoofLanternDefFactory.GetRoofLanternDefs), lStdRoofLanternDefs, "Roof Lanterns")
 			lDefs.Add(lStdGroup)
 			Return lDefs
 		End Function

@@ -25,8 +25,8 @@ Namespace Parametrics
       Me.RoofLanternType = roofLanternType
       ' Both lists are copied to arrays, so later changes to the caller's sequences do not reach
       ' this object.
-      Me.SupportedMaterials = supportedRoofLanternMaterials.ToArray
-      Me.SupportedGlazing = supportedGlazing.ToArray
+      Me.SupportedMaterials = supportedRoofLanternMaterials?.ToArray
+      Me.SupportedGlazing = supportedGlazing?.ToArray
       Me.Width = width
       ' Height is fixed at 0, with a range of 0 to 0.
       Me.Height = New DoubleParameter("", "", 0, 0, 0)

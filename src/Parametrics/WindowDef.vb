@@ -165,8 +165,8 @@ Public Class WindowDef
     Me.Name = name
     Me.WindowType = windowType
     Me.ParametricWindowElevationStyle = parametricWindowElevationStyle
-    Me.SupportedMaterials = supportedWindowMaterials.ToArray
-    Me.SupportedGlazing = supportedGlazing.ToArray
+    Me.SupportedMaterials = supportedWindowMaterials?.ToArray
+    Me.SupportedGlazing = supportedGlazing?.ToArray
     Me.Width = width
     Me.Group = group
     Me.Height = height
