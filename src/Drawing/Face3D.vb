@@ -107,10 +107,8 @@ Namespace Drawing
         ''' length within 0.0001.
         ''' </summary>
         Public Function IsOnLine(intersection As Point3D, edgeStart As Point3D, edgeEnd As Point3D) As Boolean
-            Dim dummyLine = New Line3D(edgeStart, edgeEnd)
-            Dim projIntersection = dummyLine.ProjectPoint(intersection)
-            Dim d1 = projIntersection.DistanceTo(edgeStart)
-            Dim d2 = projIntersection.DistanceTo(edgeEnd)
+            Dim d1 = intersection.DistanceTo(edgeStart)
+            Dim d2 = intersection.DistanceTo(edgeEnd)
             Return Math.Abs(edgeStart.DistanceTo(edgeEnd) - (d1 + d2)) < 0.0001
         End Function
 

@@ -786,8 +786,8 @@ Public Module Functions
                 vh = pt2
             End If
 
-            If pt1.X < p.X = p.X <= pt2.X Then
-                If (p.Y - CLng(vt.Y)) * (vh.X - vt.X) < (vh.Y - CLng(vt.Y)) * (p.X - vt.X) Then
+            If (pt1.X < p.X) = (p.X <= pt2.X) Then
+                If (p.Y - vt.Y) * (vh.X - vt.X) < (vh.Y - vt.Y) * (p.X - vt.X) Then
                     ' wn is a Boolean flipped once per crossed edge, so the result is even-odd
                     ' parity: the point is inside after an odd number of crossings.
                     wn = Not wn

@@ -69,7 +69,7 @@ Public Class Line3D
         Dim vectorToPoint = point - Me.StartPoint
         Dim crossProduct = Me.Direction.Cross(vectorToPoint)
 
-        Return crossProduct.Dot(Me.Plane.Normal) > 0
+        Return crossProduct.Dot(Vec3.Up) > 0
     End Function
 
     Public Function GetIntersection(line As Line3D) As Point3D?
@@ -84,7 +84,7 @@ Public Class Line3D
         End If
 
         Dim x = line.StartPoint - Me.StartPoint
-        Dim y = x.Dot(thisCrossLine) / crossLengthSquared
+        Dim y = x.Cross(line.Direction).Dot(thisCrossLine) / crossLengthSquared
 
         Return Me.StartPoint + (Me.Direction * y)
 
@@ -143,18 +143,18 @@ Public Class Line3D
         Dim dot2 = Me.Direction.Dot(point2 - Me.StartPoint)
 
         ' either point lies behind the start
-        If dot1 <= Epsilon OrElse dot2 <= Epsilon Then
+        If dot1 < -Epsilon OrElse dot2 < -Epsilon Then
             Return False
         End If
 
         ' Project both points onto the segment
-        ' Then check that the projections coincide and lie within the segment's length
+        ' Then check that each point lies on its projection and within the segment's length
 
         Dim projected1 = Me.ProjectPoint(point1)
         Dim projected2 = Me.ProjectPoint(point2)
 
-        ' the projections don't coincide
-        If projected1.DistanceToSquared(projected2) >= Epsilon Then
+        ' a point lies off the line
+        If projected1.DistanceToSquared(point1) >= Epsilon OrElse projected2.DistanceToSquared(point2) >= Epsilon Then
             Return False
         End If
 

@@ -91,8 +91,8 @@ Public Class Plane3D
     End Function
 
     Public Function ProjectPoint(ByVal pt As Point3D) As Point3D
-        ' DistanceToPoint is always non-negative, so the point is always moved against the normal.
-        Dim dist = Me.DistanceToPoint(pt)
+        ' Signed distance along the normal, so a point on either side is moved onto the plane.
+        Dim dist = Me.Normal.Dot(pt - Me.Point)
         Dim plane2Pt = Me.Normal * -dist
         Return pt + plane2Pt
     End Function

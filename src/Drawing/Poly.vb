@@ -323,7 +323,7 @@ Public Class Poly
             End If
             ' The X test is half-open, so a vertex shared by two edges is counted once when the
             ' ray passes through it.
-            If (newPoint.X < p.X) = (p.X <= oldPoint.X) AndAlso (p.Y - CLng(p1.Y)) * (p2.X - p1.X) < (p2.Y - CLng(p1.Y)) * (p.X - p1.X) Then
+            If (newPoint.X < p.X) = (p.X <= oldPoint.X) AndAlso (p.Y - p1.Y) * (p2.X - p1.X) < (p2.Y - p1.Y) * (p.X - p1.X) Then
                 inside = Not inside
             End If
             oldPoint = newPoint
@@ -503,7 +503,7 @@ Public Class Poly
             End If
         Next
 
-        Return False
+        Return ParallelList.Count = 4 AndAlso PerpList.Count = 4
     End Function
 
     ''' <summary>

@@ -53,7 +53,7 @@ Namespace IO
 			Dim replacementCount As Integer=0
 
 			Dim windowStart As Integer=0
-			Dim windowEnd As Integer=windowStart + GUID_LENGTH - 1
+			Dim windowEnd As Integer=Math.Min(windowStart + GUID_LENGTH, sourceText.Length) - 1
 			While windowStart<sourceText.Length
 				' A source shorter than 36 characters, or the remaining tail, is copied as is. An
 				' empty source returns an empty string.
@@ -183,6 +183,8 @@ Namespace IO
 							ms.Write(newGuidByteArray, 0, newGuidByteArray.Length)
 						End If
 					Else
+						' A false start ends here, so this byte is tested again as a possible match start.
+						If ixOldAddress>0 Then ixChunkPosition-=1
 						startPosition=Nothing
 						ixOldAddress=0
 					End If

@@ -74,20 +74,22 @@ Public Module Functions
     '''</summary>
     <Runtime.CompilerServices.Extension()>
     Public Function AngleEquals(angle1 As Double, angle2 As Double, precision As Double) As Boolean
-        ' Mod keeps the sign of the dividend, so negative angles stay negative and are corrected
-        ' below. A value within precision of PI2 is pulled down to near 0, so 2PI - tiny and 0
-        ' compare equal.
+        ' Mod keeps the sign of the dividend, so negative angles are first shifted up by PI2.
+        ' Then a value within precision of PI2 is pulled down to near 0, so 2PI - tiny, -tiny and
+        ' 0 compare equal.
         angle1 = angle1 Mod PI2
         angle2 = angle2 Mod PI2
+        If (angle1 < 0) Then
+            angle1 = angle1 + PI2
+        End If
         If (ApproxEquals(angle1, PI2, precision)) Then
             angle1 = angle1 - PI2
-        ElseIf (angle1 < 0) Then
-            angle1 = angle1 + PI2
+        End If
+        If (angle2 < 0) Then
+            angle2 = angle2 + PI2
         End If
         If (ApproxEquals(angle2, PI2, precision)) Then
             angle2 = angle2 - PI2
-        ElseIf (angle2 < 0) Then
-            angle2 = angle2 + PI2
         End If
 
         Return ApproxEquals(angle1, angle2, precision)

@@ -234,10 +234,11 @@ Namespace Snapping
             Dim Line1Angle As Double = Angle()
             Dim Line2Angle As Double = line.Angle()
             ' Adding or subtracting pi lets opposite directions count as parallel, whichever side
-            ' of the range the two angles fall on.
-            If (ApproxEquals(Line1Angle, Line2Angle, precision) OrElse
-                ApproxEquals(Line1Angle + Math.PI, Line2Angle, precision) OrElse
-                ApproxEquals(Line1Angle - Math.PI, Line2Angle, precision)) Then
+            ' of the range the two angles fall on. AngleEquals also sees angles across the wrap at
+            ' 2pi as equal.
+            If (AngleEquals(Line1Angle, Line2Angle, precision) OrElse
+                AngleEquals(Line1Angle + Math.PI, Line2Angle, precision) OrElse
+                AngleEquals(Line1Angle - Math.PI, Line2Angle, precision)) Then
                 Return True
             End If
             Return False

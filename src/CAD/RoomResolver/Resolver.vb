@@ -591,8 +591,8 @@ Namespace CAD.RoomResolver
                         ' The current segment's end is close to the next line's start point, follow it
                         Dim d As Double = lineSeg.Start.DistanceForSorting(lineSeg.End)
                         If Not d.ApproxEquals(0, Tolerance1) Then
-                            If IsNextLineValid(lineSeg, otherLine, lineSeg.End, otherLine.Start, False) Then
-                                _tempLines.Add(New LinePointPair(otherLine, lineSeg.End, otherLine.Start, d, PointTypeEnum.Start, False))
+                            If IsNextLineValid(lineSeg, otherLine, lineSeg.End, otherLine.End, False) Then
+                                _tempLines.Add(New LinePointPair(otherLine, lineSeg.End, otherLine.End, d, PointTypeEnum.Start, False))
                             End If
                         End If
 
@@ -600,8 +600,8 @@ Namespace CAD.RoomResolver
                         ' The current segment's end is close to the next line's end point, follow it
                         Dim d As Double = lineSeg.Start.DistanceForSorting(lineSeg.End)
                         If Not d.ApproxEquals(0, Tolerance1) Then
-                            If IsNextLineValid(lineSeg, otherLine, lineSeg.End, otherLine.End, False) Then
-                                _tempLines.Add(New LinePointPair(otherLine, lineSeg.End, otherLine.End, d, PointTypeEnum.End, False))
+                            If IsNextLineValid(lineSeg, otherLine, lineSeg.End, otherLine.Start, True) Then
+                                _tempLines.Add(New LinePointPair(otherLine, lineSeg.End, otherLine.Start, d, PointTypeEnum.End, True))
                             End If
                         End If
 

@@ -212,7 +212,7 @@ Public Class Room
             End If
             ' Flips on each edge that spans p.X and lies above the point, a ray cast straight up.
             ' The half-open X test counts a vertex shared by two edges once.
-            If ((p1.X < p.X) = (p.X <= p0.X)) AndAlso ((p.Y - CLng(v1.Y)) * (v2.X - v1.X) < (v2.Y - CLng(v1.Y)) * (p.X - v1.X)) Then
+            If ((p1.X < p.X) = (p.X <= p0.X)) AndAlso ((p.Y - v1.Y) * (v2.X - v1.X) < (v2.Y - v1.Y) * (p.X - v1.X)) Then
                 result = Not result
             End If
             p0 = p1
