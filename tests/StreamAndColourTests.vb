@@ -49,11 +49,13 @@ Public Class StreamAndColourTests
         Assert.Equal("", StreamHelper.ReplaceGUIDs("", map))
         Assert.Equal("x" & NewGuid.ToString(), StreamHelper.ReplaceGUIDs("x" & OldGuid.ToString(), map))
 
-        Dim bytes = {CByte(1), CByte(9)}.Concat(Pattern(OldGuid)).Concat({CByte(2), CByte(3)}).ToArray()
+        ' A false start before the first match, and a second match straight after it.
+        Dim bytes = {CByte(1), CByte(9)}.Concat(Pattern(OldGuid)).Concat(Pattern(OldGuid)).Concat({CByte(2), CByte(3)}).ToArray()
         Using ms As New System.IO.MemoryStream(bytes)
             StreamHelper.ReplaceGUID(ms, OldGuid, NewGuid)
         End Using
         Assert.Equal(Pattern(NewGuid), bytes.Skip(2).Take(18).ToArray())
+        Assert.Equal(Pattern(NewGuid), bytes.Skip(20).Take(18).ToArray())
         Assert.Equal(New Byte() {1, 9}, bytes.Take(2).ToArray())
     End Sub
 

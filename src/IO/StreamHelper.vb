@@ -181,6 +181,7 @@ Namespace IO
 							' Overwrites in place at the match start, so the stream must be
 							' writable and seekable.
 							ms.Write(newGuidByteArray, 0, newGuidByteArray.Length)
+							startPosition=Nothing
 						End If
 					Else
 						' A false start ends here, so this byte is tested again as a possible match start.
