@@ -351,7 +351,7 @@ Public Class SvgRenderer
         DrawRect(outerFrameGroup, 0, 0, sizeX, sizeY, CDbl(appearance.FrameThickness), appearance.FrameStrokeColor, appearance.FrameFillColor)
 
         ' The sill line sits OuterSillThickness above the bottom of the frame and runs across the
-        ' full width. At this point sizeY is still the full height.
+        ' full width.
         DrawLine(outerFrameGroup, translation.ToTranslateY(data.OuterSillThickness), translation.ToTranslateXY(sizeX, data.OuterSillThickness), appearance.FrameThickness, appearance.FrameStrokeColor, 1, sizeY)
 
 
@@ -360,15 +360,14 @@ Public Class SvgRenderer
 
         'Adjust for outerFrame
         sizeX = sizeX - frameStyleGroupInsetThickness
-        ' From here on, sizeX and sizeY describe the inner opening rather than the whole frame.
-        ' Example: 1200 by 1000 with JambWidth 60 and OuterSillThickness 40 gives 1080 by 840.
-        ' Every later DrawRect and DrawLine call flips Y against this reduced sizeY, not the full
-        ' height.
-        sizeY = sizeY - frameStyleGroupInsetThickness
-        sizeY -= data.OuterSillThickness
+        ' From here on, sizeX and innerSizeY describe the inner opening rather than the whole
+        ' frame. Example: 1200 by 1000 with JambWidth 60 and OuterSillThickness 40 gives 1080 by
+        ' 840. sizeY stays the full height, so every DrawRect and DrawLine call flips Y against the
+        ' drawing's height.
+        Dim innerSizeY As Double = sizeY - frameStyleGroupInsetThickness - data.OuterSillThickness
 
         Dim sizeXHalf As Double = sizeX / 2
-        Dim sizeYHalf As Double = sizeY / 2
+        Dim sizeYHalf As Double = innerSizeY / 2
 
         'Define the remaining rectangle
         Dim centre As Point2D = New Point2D(sizeXHalf, sizeYHalf) + translate2
@@ -407,10 +406,10 @@ Public Class SvgRenderer
             subPanels.SetAttribute("class", "elementPanesGroup")
             ' XPos and YPos give the panel centre as a fraction of the inner opening. Example:
             ' XPos 0.25 in a 1080 wide opening puts the centre 270 from the opening's left edge.
-            Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, panel.YPos * sizeY) + translate2
+            Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, panel.YPos * innerSizeY) + translate2
 
             Dim panelSizeX = panel.XSize * sizeX
-            Dim panelSizeY = panel.YSize * sizeY
+            Dim panelSizeY = panel.YSize * innerSizeY
             Dim halfPanelSizeX = panelSizeX / 2
             Dim halfPanelSizeY = panelSizeY / 2
 
@@ -672,7 +671,7 @@ Public Class SvgRenderer
             ' Example: a 1080 by 840 opening becomes 980 by 740, and the origin moves 50 in along
             ' each axis.
             sizeX = sizeX - inset * 2
-            sizeY = sizeY - inset * 2
+            innerSizeY = innerSizeY - inset * 2
             translate2 = translate2.ToTranslateXY(inset, inset)
         End If
         ' Bars are drawn in a second pass because they are clipped against every glazing rectangle
@@ -685,7 +684,7 @@ Public Class SvgRenderer
 
                 Select Case panel.PanelType
                     Case PanelTypeEnum.HBar
-                        Dim barY As Double = panel.YPos * sizeY
+                        Dim barY As Double = panel.YPos * innerSizeY
                         If extendSizeYForSash Then
                             ' Bars above the middle move up by a quarter jamb and the rest move
                             ' down by the same amount. An HBar at exactly 0.5 moves down.
@@ -719,7 +718,7 @@ Public Class SvgRenderer
                             End If
                         Next
                     Case PanelTypeEnum.VBar
-                        Dim barY As Double = panel.YPos * sizeY
+                        Dim barY As Double = panel.YPos * innerSizeY
                         ' VBars at YPos 0, at YPos 1 or at exactly 0.5 are not moved.
                         If extendSizeYForSash AndAlso panel.YPos > 0 AndAlso panel.YPos < 1 Then
                             If panel.YPos > 0.5 Then
@@ -729,7 +728,7 @@ Public Class SvgRenderer
                             End If
                         End If
                         Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, barY) + translate2
-                        Dim panelSizeY = panel.YSize * sizeY
+                        Dim panelSizeY = panel.YSize * innerSizeY
                         ' A VBar runs YSize of the height upward from its start point.
                         Dim barLine = New Line(New Point2D(centrePoint.X, centrePoint.Y), New Point2D(centrePoint.X, centrePoint.Y + panelSizeY))
                         Dim results As New List(Of Line)
@@ -852,13 +851,12 @@ Public Class SvgRenderer
 
         'Adjust for outerFrame
         sizeX = sizeX - frameStyleGroupInsetThickness
-        ' From here on, sizeX and sizeY describe the inner opening. Every later flip uses this
-        ' reduced height, as in GetSvg for WindowData.
-        sizeY = sizeY - frameStyleGroupInsetThickness
-        sizeY -= data.OuterSillThickness
+        ' From here on, sizeX and innerSizeY describe the inner opening. sizeY stays the full
+        ' height, so every later flip is against the drawing's height, as in GetSvg for WindowData.
+        Dim innerSizeY As Double = sizeY - frameStyleGroupInsetThickness - data.OuterSillThickness
 
         Dim sizeXHalf As Double = sizeX / 2
-        Dim sizeYHalf As Double = sizeY / 2
+        Dim sizeYHalf As Double = innerSizeY / 2
 
         'Define the remaining rectangle
         Dim centre As Point2D = New Point2D(sizeXHalf, sizeYHalf) + translate2
@@ -893,9 +891,9 @@ Public Class SvgRenderer
             subPanels.SetAttribute("class", "elementPanesGroup")
 
             ' Panel centres are fractions of the inner opening, measured from translate2.
-            Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, panel.YPos * sizeY) + translate2
+            Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, panel.YPos * innerSizeY) + translate2
             Dim panelSizeX = panel.XSize * sizeX
-            Dim panelSizeY = panel.YSize * sizeY
+            Dim panelSizeY = panel.YSize * innerSizeY
             Dim halfPanelSizeX = panelSizeX / 2
             Dim halfPanelSizeY = panelSizeY / 2
             Dim panelTL As Point2D = centrePoint.ToTranslateXY(-halfPanelSizeX, -halfPanelSizeY)
@@ -1175,7 +1173,7 @@ Public Class SvgRenderer
 
                 Select Case panel.PanelType
                     Case PanelTypeEnum.HBar
-                        Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, panel.YPos * sizeY) + translate2
+                        Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, panel.YPos * innerSizeY) + translate2
                         Dim panelSizeX = panel.XSize * sizeX
                         Dim barLine = New Line(New Point2D(centrePoint.X, centrePoint.Y), New Point2D(centrePoint.X + panelSizeX, centrePoint.Y))
                         Dim results As New List(Of Line)
@@ -1190,8 +1188,8 @@ Public Class SvgRenderer
                             End If
                         Next
                     Case PanelTypeEnum.VBar
-                        Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, panel.YPos * sizeY) + translate2
-                        Dim panelSizeY = panel.YSize * sizeY
+                        Dim centrePoint As Point2D = New Point2D(panel.XPos * sizeX, panel.YPos * innerSizeY) + translate2
+                        Dim panelSizeY = panel.YSize * innerSizeY
                         Dim barLine = New Line(New Point2D(centrePoint.X, centrePoint.Y), New Point2D(centrePoint.X, centrePoint.Y + panelSizeY))
                         Dim results As New List(Of Line)
                         For Each glazingPoly In allGlazingPolys
