@@ -106,22 +106,16 @@ Partial Public Class PanelFactory
         Dim middle As New WindowPanel(PanelTypeEnum.Fixed, 0.5, bottomHeight + (middleHeight / 2), 1, middleHeight)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.Vertical3PanelMiddleOpenerTopHung
-            middle.PanelType = PanelTypeEnum.Opener
-            middle.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(middle, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.Vertical3PanelMiddleOpenerLeftHung
-            middle.PanelType = PanelTypeEnum.Opener
-            middle.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(middle, OpenerHingeOrientationEnum.Left)
           Case ParametricWindowElevationStyleEnum.Vertical3PanelMiddleOpenerRightHung
-            middle.PanelType = PanelTypeEnum.Opener
-            middle.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(middle, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.Vertical3PanelTopOpenerTopHung
-            top.PanelType = PanelTypeEnum.Opener
-            top.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(top, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.Vertical3PanelTopAndMiddleOpenerTopHung
-            top.PanelType = PanelTypeEnum.Opener
-            top.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            middle.PanelType = PanelTypeEnum.Opener
-            middle.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(top, OpenerHingeOrientationEnum.Up)
+            MakeOpener(middle, OpenerHingeOrientationEnum.Up)
         End Select
         panels.Add(top)
         panels.Add(middle)
@@ -159,22 +153,16 @@ Partial Public Class PanelFactory
         Dim right As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 0.5, rightWidth, 1)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementLeftOpenerTop ' Top hung opener next to fixed
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(left, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementRightOpenerTop ' Fixed next to top hung opener
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(right, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementLeftOpener ' Side hung next to fixed
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(left, OpenerHingeOrientationEnum.Left)
           Case ParametricWindowElevationStyleEnum.CasementRightOpener ' Fixed next to side hung
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(right, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementRightAndLeftOpeners ' Double side hung opener
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(left, OpenerHingeOrientationEnum.Left)
+            MakeOpener(right, OpenerHingeOrientationEnum.Right)
         End Select
         panels.Add(left)
         panels.Add(right)
@@ -202,22 +190,17 @@ Partial Public Class PanelFactory
         Dim bottomLeft As New WindowPanel(PanelTypeEnum.Fixed, leftWidth / 2, bottomHeight / 2, leftWidth, bottomHeight)
         Dim right As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 0.5, rightWidth, 1)
         If windowData.ParametricElevationStyle.Value <> ParametricWindowElevationStyleEnum.ThreePanesWithOneRightSidePane Then
-          topLeft.PanelType = PanelTypeEnum.Opener
-          topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
         End If
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementTopAndBottomLeftOpenerTopHung ' Two left hand top hung openers and fixed light
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementLeftOpenerTopOpener ' Top over side hung opener next to fixed
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
           Case ParametricWindowElevationStyleEnum.CasementRightOpenerTopHungTopLeftOpenerTopHung ' Left top hung over fixed with full height top hung right hand
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(right, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementRightOpenerTopOpenerLeft ' Top over fixed next to side hung
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(right, OpenerHingeOrientationEnum.Right)
         End Select
         panels.Add(topLeft)
         panels.Add(bottomLeft)
@@ -246,22 +229,17 @@ Partial Public Class PanelFactory
         Dim topRight As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 1 - (topHeight / 2), rightWidth, topHeight)
         Dim bottomRight As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), bottomHeight / 2, rightWidth, bottomHeight)
         If windowData.ParametricElevationStyle.Value <> ParametricWindowElevationStyleEnum.ThreePanesWithOneLeftSidePane Then
-          topRight.PanelType = PanelTypeEnum.Opener
-          topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
         End If
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementTopAndBottomRightOpenerTopHung ' Two right hand top hung openers and fixed light
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementRightOpenerTopOpener ' Fixed next to top over side hung opener
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementLeftOpenerTopHungTopRightOpenerTopHung ' Right top hung over fixed with full height top hung left hand
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(left, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementLeftOpenerTopOpenerRight ' Side hung next to top over fixed
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(left, OpenerHingeOrientationEnum.Left)
         End Select
         panels.Add(left)
         panels.Add(topRight)
@@ -296,45 +274,29 @@ Partial Public Class PanelFactory
         Dim bottomRight As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), bottomHeight / 2, rightWidth, bottomHeight)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementBottomLeftOpenerLeftHung
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
           Case ParametricWindowElevationStyleEnum.CasementBottomRightOpenerRightHung
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementBottomOpenersTopHung
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementBottomOpenersLeftAndRightHung
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementTopAndBottomLeftOpenersTopAndLeftHung
-            top.PanelType = PanelTypeEnum.Opener
-            top.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(top, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
           Case ParametricWindowElevationStyleEnum.CasementTopAndBottomRightOpenersTopAndRightHung
-            top.PanelType = PanelTypeEnum.Opener
-            top.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(top, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementTopAndBottomLeftRightOpenersTopHung
-            top.PanelType = PanelTypeEnum.Opener
-            top.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(top, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementTopAndBottomLeftRightOpeners ' Without the top hung qualifier the bottom openers are side hung
-            top.PanelType = PanelTypeEnum.Opener
-            top.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(top, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
         End Select
         panels.Add(top)
         panels.Add(bottomLeft)
@@ -377,40 +339,26 @@ Partial Public Class PanelFactory
         Dim bottomRight As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), bottomHeight / 2, rightWidth, bottomHeight)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.Casement2TopOpenersTopHungTwoFixedLower
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementQuadTopLeftTopHungOpenerBottomLeftLeftHungOpener
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
           Case ParametricWindowElevationStyleEnum.CasementQuadTopRightTopHungOpenerBottomRightRightHungOpener
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementQuadTopRightTopHungOpenerBottomLeftLeftHungOpener
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
           Case ParametricWindowElevationStyleEnum.CasementQuadTopLeftTopHungOpenerBottomRightRightHungOpener
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementQuadTopOpenersTopHungBottomOpeners
             ' The bottom openers are side hung on the outer jambs.
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
         End Select
         panels.Add(topLeft)
         panels.Add(topRight)
@@ -434,31 +382,21 @@ Partial Public Class PanelFactory
         Dim right As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 0.5, rightWidth, 1)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesCentreOpenerTopHung
-            centre.PanelType = PanelTypeEnum.Opener
-            centre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(centre, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesCentreOpenerLeftHung
-            centre.PanelType = PanelTypeEnum.Opener
-            centre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
+            MakeOpener(centre, OpenerHingeOrientationEnum.Left)
           Case ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesCentreOpenerRightHung
-            centre.PanelType = PanelTypeEnum.Opener
-            centre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(centre, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesSideOpenersTopHung
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(left, OpenerHingeOrientationEnum.Up)
+            MakeOpener(right, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesSideOpeners
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(left, OpenerHingeOrientationEnum.Left)
+            MakeOpener(right, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementThreeHorizontalPanesOpenersTopHung
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            centre.PanelType = PanelTypeEnum.Opener
-            centre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(left, OpenerHingeOrientationEnum.Up)
+            MakeOpener(centre, OpenerHingeOrientationEnum.Up)
+            MakeOpener(right, OpenerHingeOrientationEnum.Up)
         End Select
         panels.Add(left)
         panels.Add(centre)
@@ -498,48 +436,30 @@ Partial Public Class PanelFactory
         Dim centreTop As New WindowPanel(PanelTypeEnum.Fixed, leftWidth + (centreWidth / 2), 1 - (centreTopHeight / 2), centreWidth, centreTopHeight)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementSixPanesLowerSideOpenersCentreTopOpener
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
-            centreTop.PanelType = PanelTypeEnum.Opener
-            centreTop.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
+            MakeOpener(centreTop, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementSixPanesUpperSideOpeners
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementSixPanesUpperSideOpenersCentreTopOpener
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
-            centreTop.PanelType = PanelTypeEnum.Opener
-            centreTop.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Right)
+            MakeOpener(centreTop, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementFivePanelLargeCentrePaneLowerSideOpeners
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementFivePanelLargeCentrePaneSideOpenersTopHung
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementFivePanelLargeCentrePaneSideOpenersUpperTopHung
             ' All four side panes open: the upper ones top hung, the lower ones side hung.
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            bottomLeft.PanelType = PanelTypeEnum.Opener
-            bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            bottomRight.PanelType = PanelTypeEnum.Opener
-            bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
+            MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
         End Select
         panels.Add(topLeft)
         panels.Add(bottomLeft)
@@ -573,22 +493,15 @@ Partial Public Class PanelFactory
         Dim right As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 0.5, rightWidth, 1)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementTopAndSideOpenersTopHung
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            centreTop.PanelType = PanelTypeEnum.Opener
-            centreTop.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(left, OpenerHingeOrientationEnum.Up)
+            MakeOpener(centreTop, OpenerHingeOrientationEnum.Up)
+            MakeOpener(right, OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementTopAndSideOpeners
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            centreTop.PanelType = PanelTypeEnum.Opener
-            centreTop.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(left, OpenerHingeOrientationEnum.Left)
+            MakeOpener(centreTop, OpenerHingeOrientationEnum.Up)
+            MakeOpener(right, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementLargeSidePanelsCentrePaneWithTopOpener
-            centreTop.PanelType = PanelTypeEnum.Opener
-            centreTop.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(centreTop, OpenerHingeOrientationEnum.Up)
         End Select
         panels.Add(left)
         panels.Add(centreTop)
@@ -610,17 +523,12 @@ Partial Public Class PanelFactory
         Dim topRight As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 1 - (topHeight / 2), rightWidth, topHeight)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementThreeHorizontalTopPanesSideOpenersOneLowerPane
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Left)
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementThreeHorizontalTopPanesTopHungOneLowerPane
-            topLeft.PanelType = PanelTypeEnum.Opener
-            topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            topCentre.PanelType = PanelTypeEnum.Opener
-            topCentre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            topRight.PanelType = PanelTypeEnum.Opener
-            topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+            MakeOpener(topCentre, OpenerHingeOrientationEnum.Up)
+            MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
         End Select
         panels.Add(topLeft)
         panels.Add(topCentre)
@@ -643,15 +551,11 @@ Partial Public Class PanelFactory
         Dim right As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 0.5, rightWidth, 1)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementFourHorizontalPanesSideOpeners
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(left, OpenerHingeOrientationEnum.Left)
+            MakeOpener(right, OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementFourHorizontalPanesSideOpenersTopHung
-            left.PanelType = PanelTypeEnum.Opener
-            left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            right.PanelType = PanelTypeEnum.Opener
-            right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(left, OpenerHingeOrientationEnum.Up)
+            MakeOpener(right, OpenerHingeOrientationEnum.Up)
         End Select
         panels.Add(left)
         panels.Add(New WindowPanel(PanelTypeEnum.Fixed, leftWidth + (centreWidth / 2), 0.5, centreWidth, 1))
@@ -699,29 +603,19 @@ Partial Public Class PanelFactory
         Next
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementEightPanesBottomCornerOpenersTopCornerOpenersTopHung
-            grid(0, 0).PanelType = PanelTypeEnum.Opener
-            grid(0, 0).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            grid(0, 3).PanelType = PanelTypeEnum.Opener
-            grid(0, 3).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            grid(1, 0).PanelType = PanelTypeEnum.Opener
-            grid(1, 0).OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            grid(1, 3).PanelType = PanelTypeEnum.Opener
-            grid(1, 3).OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(grid(0, 0), OpenerHingeOrientationEnum.Up)
+            MakeOpener(grid(0, 3), OpenerHingeOrientationEnum.Up)
+            MakeOpener(grid(1, 0), OpenerHingeOrientationEnum.Left)
+            MakeOpener(grid(1, 3), OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementEightPanesBottomCornerOpenersCentreTopOpenersTopHung
-            grid(0, 1).PanelType = PanelTypeEnum.Opener
-            grid(0, 1).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            grid(0, 2).PanelType = PanelTypeEnum.Opener
-            grid(0, 2).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-            grid(1, 0).PanelType = PanelTypeEnum.Opener
-            grid(1, 0).OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-            grid(1, 3).PanelType = PanelTypeEnum.Opener
-            grid(1, 3).OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+            MakeOpener(grid(0, 1), OpenerHingeOrientationEnum.Up)
+            MakeOpener(grid(0, 2), OpenerHingeOrientationEnum.Up)
+            MakeOpener(grid(1, 0), OpenerHingeOrientationEnum.Left)
+            MakeOpener(grid(1, 3), OpenerHingeOrientationEnum.Right)
           Case ParametricWindowElevationStyleEnum.CasementSixPanelVerticalTopLeftOpenerTopHung
-            grid(0, 0).PanelType = PanelTypeEnum.Opener
-            grid(0, 0).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(grid(0, 0), OpenerHingeOrientationEnum.Up)
           Case ParametricWindowElevationStyleEnum.CasementSixPanelVerticalTopRightOpenerTopHung
-            grid(0, 1).PanelType = PanelTypeEnum.Opener
-            grid(0, 1).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(grid(0, 1), OpenerHingeOrientationEnum.Up)
         End Select
         For Each pane As WindowPanel In grid
           panels.Add(pane)
@@ -747,24 +641,18 @@ Partial Public Class PanelFactory
         ' All four open the lower side panes (side hung, top hung in the five top hung style); all
         ' but the lower side openers open the upper side panes, top hung.
         If windowData.ParametricElevationStyle.Value <> ParametricWindowElevationStyleEnum.CasementSixPanesLowerSideOpeners Then
-          topLeft.PanelType = PanelTypeEnum.Opener
-          topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-          topRight.PanelType = PanelTypeEnum.Opener
-          topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+          MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
         End If
-        bottomLeft.PanelType = PanelTypeEnum.Opener
-        bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-        bottomRight.PanelType = PanelTypeEnum.Opener
-        bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+        MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
+        MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
         Select Case windowData.ParametricElevationStyle.Value
           Case ParametricWindowElevationStyleEnum.CasementSixPanesFiveTopHungOpeners
-            topCentre.PanelType = PanelTypeEnum.Opener
-            topCentre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(topCentre, OpenerHingeOrientationEnum.Up)
             bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
             bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
           Case ParametricWindowElevationStyleEnum.CasementSixPanesThreeUpperTopHungOpenersTwoSideOpeners
-            topCentre.PanelType = PanelTypeEnum.Opener
-            topCentre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(topCentre, OpenerHingeOrientationEnum.Up)
         End Select
         panels.AddRange(New WindowPanel() {topLeft, bottomLeft, topCentre, bottomCentre, topRight, bottomRight})
 
@@ -806,12 +694,9 @@ Partial Public Class PanelFactory
         Dim topCentre As New WindowPanel(PanelTypeEnum.Fixed, leftWidth + (centreWidth / 2), 1 - (topHeight / 2), centreWidth, topHeight)
         Dim topRight As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 1 - (topHeight / 2), rightWidth, topHeight)
         If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementLeftSideOpenerWithTwoHorizontalUpperOpeners Then
-          left.PanelType = PanelTypeEnum.Opener
-          left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-          topCentre.PanelType = PanelTypeEnum.Opener
-          topCentre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-          topRight.PanelType = PanelTypeEnum.Opener
-          topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          MakeOpener(left, OpenerHingeOrientationEnum.Left)
+          MakeOpener(topCentre, OpenerHingeOrientationEnum.Up)
+          MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
         End If
         panels.Add(left)
         panels.Add(topCentre)
@@ -831,12 +716,9 @@ Partial Public Class PanelFactory
         Dim topCentre As New WindowPanel(PanelTypeEnum.Fixed, leftWidth + (centreWidth / 2), 1 - (topHeight / 2), centreWidth, topHeight)
         Dim right As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 0.5, rightWidth, 1)
         If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementRightSideOpenerWithTwoHorizontalUpperOpeners Then
-          topLeft.PanelType = PanelTypeEnum.Opener
-          topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-          topCentre.PanelType = PanelTypeEnum.Opener
-          topCentre.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-          right.PanelType = PanelTypeEnum.Opener
-          right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+          MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+          MakeOpener(topCentre, OpenerHingeOrientationEnum.Up)
+          MakeOpener(right, OpenerHingeOrientationEnum.Right)
         End If
         panels.Add(topLeft)
         panels.Add(topCentre)
@@ -859,14 +741,10 @@ Partial Public Class PanelFactory
         Dim topRight As New WindowPanel(PanelTypeEnum.Fixed, 0.5 + (paneWidth / 2), 1 - (topHeight / 2), paneWidth, topHeight)
         Dim right As New WindowPanel(PanelTypeEnum.Fixed, 1 - (sideWidth / 2), 0.5, sideWidth, 1)
         If isOpener Then
-          left.PanelType = PanelTypeEnum.Opener
-          left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-          topLeft.PanelType = PanelTypeEnum.Opener
-          topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-          topRight.PanelType = PanelTypeEnum.Opener
-          topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-          right.PanelType = PanelTypeEnum.Opener
-          right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+          MakeOpener(left, OpenerHingeOrientationEnum.Left)
+          MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+          MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
+          MakeOpener(right, OpenerHingeOrientationEnum.Right)
         End If
         panels.AddRange(New WindowPanel() {left, topLeft, topRight, right})
         panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 0.5, bottomHeight / 2, 2 * paneWidth, bottomHeight))
@@ -898,14 +776,10 @@ Partial Public Class PanelFactory
         Dim topRight As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 1 - (topHeight / 2), rightWidth, topHeight)
         Dim bottomRight As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), bottomHeight / 2, rightWidth, bottomHeight)
         If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementSixPanesCornerOpenersWithTwoVerticalCentrePanes Then
-          topLeft.PanelType = PanelTypeEnum.Opener
-          topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-          bottomLeft.PanelType = PanelTypeEnum.Opener
-          bottomLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-          topRight.PanelType = PanelTypeEnum.Opener
-          topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
-          bottomRight.PanelType = PanelTypeEnum.Opener
-          bottomRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+          MakeOpener(topLeft, OpenerHingeOrientationEnum.Left)
+          MakeOpener(bottomLeft, OpenerHingeOrientationEnum.Left)
+          MakeOpener(topRight, OpenerHingeOrientationEnum.Right)
+          MakeOpener(bottomRight, OpenerHingeOrientationEnum.Right)
         End If
         panels.AddRange(New WindowPanel() {topLeft, bottomLeft, topRight, bottomRight})
         panels.Add(New WindowPanel(PanelTypeEnum.Fixed, leftWidth + (centreWidth / 2), 0.5, centreWidth, 1))
@@ -925,14 +799,10 @@ Partial Public Class PanelFactory
         Dim topRight As New WindowPanel(PanelTypeEnum.Fixed, leftWidth + (centreWidth * 1.5), 1 - (topHeight / 2), centreWidth, topHeight)
         Dim right As New WindowPanel(PanelTypeEnum.Fixed, 1 - (rightWidth / 2), 0.5, rightWidth, 1)
         If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementSideOpenersWithQuadCentrePanesTopOpenersTopHung Then
-          left.PanelType = PanelTypeEnum.Opener
-          left.OpenerHingeOrientation = OpenerHingeOrientationEnum.Left
-          topLeft.PanelType = PanelTypeEnum.Opener
-          topLeft.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-          topRight.PanelType = PanelTypeEnum.Opener
-          topRight.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
-          right.PanelType = PanelTypeEnum.Opener
-          right.OpenerHingeOrientation = OpenerHingeOrientationEnum.Right
+          MakeOpener(left, OpenerHingeOrientationEnum.Left)
+          MakeOpener(topLeft, OpenerHingeOrientationEnum.Up)
+          MakeOpener(topRight, OpenerHingeOrientationEnum.Up)
+          MakeOpener(right, OpenerHingeOrientationEnum.Right)
         End If
         panels.AddRange(New WindowPanel() {left, topLeft, topRight, right})
         panels.Add(New WindowPanel(PanelTypeEnum.Fixed, leftWidth + (centreWidth / 2), bottomHeight / 2, centreWidth, bottomHeight))
@@ -1007,8 +877,7 @@ Partial Public Class PanelFactory
           For row As Integer = 0 To heights.Count - 1
             Dim pane As New WindowPanel(PanelTypeEnum.Fixed, x + (widths(column) / 2), y - (heights(row) / 2), widths(column), heights(row))
             If row = 0 AndAlso Array.IndexOf(openColumns, column) >= 0 Then
-              pane.PanelType = PanelTypeEnum.Opener
-              pane.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+              MakeOpener(pane, OpenerHingeOrientationEnum.Up)
             End If
             panels.Add(pane)
             y -= heights(row)
@@ -1054,12 +923,10 @@ Partial Public Class PanelFactory
             Dim top As New WindowPanel(PanelTypeEnum.Fixed, centreX, 1 - (topHeight / 2), widths(column), topHeight)
             Dim bottom As New WindowPanel(PanelTypeEnum.Fixed, centreX, bottomHeight / 2, widths(column), bottomHeight)
             If style <> ParametricWindowElevationStyleEnum.CasementDoubleSingleDoubleSingleDoublePanes Then
-              top.PanelType = PanelTypeEnum.Opener
-              top.OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+              MakeOpener(top, OpenerHingeOrientationEnum.Up)
             End If
             If style = ParametricWindowElevationStyleEnum.CasementFiveHorizontalPanesWithDoubleOpenersToTheSideAndCentreTopOpener AndAlso column <> 2 Then
-              bottom.PanelType = PanelTypeEnum.Opener
-              bottom.OpenerHingeOrientation = If(column = 0, OpenerHingeOrientationEnum.Left, OpenerHingeOrientationEnum.Right)
+              MakeOpener(bottom, If(column = 0, OpenerHingeOrientationEnum.Left, OpenerHingeOrientationEnum.Right))
             End If
             panels.Add(top)
             panels.Add(bottom)
@@ -1183,8 +1050,7 @@ Partial Public Class PanelFactory
           Next
         Next
         If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementNinePanesTopCentreTopHung Then
-          panels(1).PanelType = PanelTypeEnum.Opener
-          panels(1).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          MakeOpener(panels(1), OpenerHingeOrientationEnum.Up)
         End If
 
       ' Two columns by three rows, all fixed: LeftWidth is the left column, TopHeight and
@@ -1228,8 +1094,7 @@ Partial Public Class PanelFactory
             openers = {1, 2}
         End Select
         For Each i As Integer In openers
-          panels(i).PanelType = PanelTypeEnum.Opener
-          panels(i).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+          MakeOpener(panels(i), OpenerHingeOrientationEnum.Up)
         Next
 
       ' Two by two, top hung openers: OpenerWidth is the width of the opener column (the left one
@@ -1274,8 +1139,7 @@ Partial Public Class PanelFactory
         Next
         For i As Integer = 0 To 5
           If windowData.ParametricElevationStyle.Value = ParametricWindowElevationStyleEnum.CasementSixPanesTopHungOpeners OrElse i = 1 OrElse i = 4 Then
-            panels(i).PanelType = PanelTypeEnum.Opener
-            panels(i).OpenerHingeOrientation = OpenerHingeOrientationEnum.Up
+            MakeOpener(panels(i), OpenerHingeOrientationEnum.Up)
           End If
         Next
 
@@ -1547,6 +1411,14 @@ Partial Public Class PanelFactory
     End Select
     Return panels
   End Function
+
+  ''' <summary>
+  ''' Turns a pane of a layout into an opener hung on the given side.
+  ''' </summary>
+  Private Shared Sub MakeOpener(panel As WindowPanel, hinge As OpenerHingeOrientationEnum)
+    panel.PanelType = PanelTypeEnum.Opener
+    panel.OpenerHingeOrientation = hinge
+  End Sub
 #End Region
 
 End Class
