@@ -13,7 +13,7 @@ Public Class CompositeColor
     Public Shared ReadOnly LightOak As New NamedColor("Light Oak", "#935b30")
     Public Shared ReadOnly OxfordBlue As New NamedColor("Oxford Blue", "#002147")
     Public Shared ReadOnly Red As New NamedColor("Red", "#831e2b")
-    Public Shared ReadOnly Rosewood As New NamedColor("Black", "#151C1E")
+    Public Shared ReadOnly Rosewood As New NamedColor("Rosewood", "#65000B")
     Public Shared ReadOnly SlateGrey As New NamedColor("Slate Grey", "#514d4c")
     Public Shared ReadOnly White As New NamedColor("White", "#F7F7F5")
 
