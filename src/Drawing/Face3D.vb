@@ -97,7 +97,7 @@ Namespace Drawing
                 Dim pt2 = pts((p1 + 1) Mod pts.Count)
                 Dim line = New Line3D(pt1, pt2)
                 If line.IsOnLine(projection, 0.0001) AndAlso
-                    line.IsOnLineSegment(pt1, pt2) Then Return True
+                    IsOnLine(projection, pt1, pt2) Then Return True
             Next
             Return False
         End Function
