@@ -364,15 +364,15 @@ Public Class Parametric
                             Exit Select
                         Case 3
                             ''arc sine
-                            p.Value = System.Math.Asin(Me.GetVal(p.First) * GARTERO.Shared.Mathematics.Functions.DegsToRad)
+                            p.Value = System.Math.Asin(Me.GetVal(p.First)) / GARTERO.Shared.Mathematics.Functions.DegsToRad
                             Exit Select
                         Case 4
                             ''arc cosine
-                            p.Value = System.Math.Acos(Me.GetVal(p.First) * GARTERO.Shared.Mathematics.Functions.DegsToRad)
+                            p.Value = System.Math.Acos(Me.GetVal(p.First)) / GARTERO.Shared.Mathematics.Functions.DegsToRad
                             Exit Select
                         Case 5
                             ''arc tangent
-                            p.Value = System.Math.Atan(Me.GetVal(p.First) * GARTERO.Shared.Mathematics.Functions.DegsToRad)
+                            p.Value = System.Math.Atan(Me.GetVal(p.First)) / GARTERO.Shared.Mathematics.Functions.DegsToRad
                             Exit Select
                         Case Else
                             ''square root
