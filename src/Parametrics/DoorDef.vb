@@ -614,6 +614,9 @@ Namespace Parametrics
             If Me.TopHeight IsNot Nothing Then validationResults.Add(Me.TopHeight.Validate())
             If Me.Width IsNot Nothing Then validationResults.Add(Me.Width.Validate())
             If Me.ToplightHeight IsNot Nothing Then validationResults.Add(Me.ToplightHeight.Validate())
+            If Me.SidelightWidth IsNot Nothing Then validationResults.Add(Me.SidelightWidth.Validate())
+            If Me.OpenerOverlap IsNot Nothing Then validationResults.Add(Me.OpenerOverlap.Validate())
+            If Me.OpenerFrameThickness IsNot Nothing Then validationResults.Add(Me.OpenerFrameThickness.Validate())
             Dim invalidResults As IEnumerable(Of ParameterValidationResult) = validationResults.Where(Function(x) Not x.IsValid)
             If invalidResults.Any() Then Return ParameterValidationResult.Invalid(invalidResults.SelectMany(Function(x) x.ErrorMessages)) Else Return ParameterValidationResult.Valid()
         End Function
