@@ -734,11 +734,11 @@ Namespace Parametrics
                                             Dim pt1 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(ra_ent.Var1))
                                             Dim pt2 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(ra_ent.Var2))
 
-                                            Dim x_shift As Double = i - 1
-                                            Dim y_shift As Double = j - 1
+                                            Dim x_shift As Double = (i - 1) * sp_x
+                                            Dim y_shift As Double = (j - 1) * sp_y
 
-                                            Dim p1 As Point2D = New Point2D(pt1.X, pt1.Y).ToTranslateX(parentElementWidth / 2)
-                                            Dim p2 As Point2D = New Point2D(pt2.X, pt2.Y).ToTranslateX(parentElementWidth / 2)
+                                            Dim p1 As Point2D = New Point2D(pt1.X + x_shift, pt1.Y + y_shift).ToTranslateX(parentElementWidth / 2)
+                                            Dim p2 As Point2D = New Point2D(pt2.X + x_shift, pt2.Y + y_shift).ToTranslateX(parentElementWidth / 2)
                                             DrawLine(entitiesGroupElement, p1, p2, strokeThickness, strokeColorOverride, 1, parentElementHeight)
                                             If listOfLinesForGlazing IsNot Nothing Then
                                                 listOfLinesForGlazing.Add(New Line(p1, p2))
