@@ -99,8 +99,8 @@ Public Enum ParametricDoorElevationStyleEnum
     PatioRightOpenerHorizontalBarWithLeftSideLightHorizontalBar = 80
     PatioLeftOpenerHorizontalBarWithRightSideLightHorizontalBar = 81
     ''' <summary>
-    ''' From here on, values follow declaration order rather than the single and Double pattern
-    ''' above, so no style can be derived from another by arithmetic.
+    ''' From here on, values do not follow the single and Double pattern above, so no style can be
+    ''' derived from another by arithmetic.
     ''' </summary>
     FourPanelType2HalfGlazed = 82
     SixPanelType1Glazed2 = 83
@@ -113,7 +113,7 @@ Public Enum ParametricDoorElevationStyleEnum
     TwoPanelType2GlassUpperPanel = 90
     GarageDoorCorrugated = 91
     GarageDoorPanelled = 92
-    GarageDoorPanelledGlazed = 92
+    GarageDoorPanelledGlazed = 125
     FrenchDoubleDoors = 93
     FrenchDoubleDoorsWithBars = 94
     FrenchDoubleDoorsWithToplight = 95
