@@ -121,7 +121,7 @@ Namespace Parametrics
     End Sub
     Public Function Copy() As RoofLanternDef
 
-      Dim s = New RoofLanternDef(Name, RoofLanternStyle, RoofLanternType, Width.Copy, Height.Copy, Group, SupportedMaterials, SupportedGlazing)
+      Dim s = New RoofLanternDef(Name, RoofLanternStyle, RoofLanternType, Width.Copy, Length?.Copy, Group, SupportedMaterials, SupportedGlazing)
 
       With s
         .Description = Description
