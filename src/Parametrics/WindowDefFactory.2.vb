@@ -103,6 +103,7 @@ Namespace Parametrics
                 .Popularity = 100}
 
             p.SetModuleWidthCalculationMode(ModuleWidthCalculationModeEnum.HalfWidth)
+            p.CalculateCalculatedParameters()
             Return p
         End Function
 
@@ -571,6 +572,7 @@ Namespace Parametrics
 
             s.SetModuleWidthCalculationMode(ModuleWidthCalculationModeEnum.HalfWidth)
             s.SetTransomHeightCalculationMode(TransomHeightCalculationModeEnum.HalfHeight)
+            s.CalculateCalculatedParameters()
             Return s
         End Function
 
