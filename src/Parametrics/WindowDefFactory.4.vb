@@ -108,6 +108,7 @@ Namespace Parametrics
 
             wd.SetModuleWidthCalculationMode(ModuleWidthCalculationModeEnum.ThirdWidth)
             wd.SetTransomHeightCalculationMode(TransomHeightCalculationModeEnum.HalfHeight)
+            wd.CalculateCalculatedParameters()
 
             Return wd
         End Function
