@@ -65,7 +65,7 @@ Partial Public Class WindowPanelTests
 
         ' Style S11 splits its sash two fifths over three fifths; Style S9 bars only the upper sash.
         Assert.Equal(0.4, panelsOf("Style S11").Single(Function(p) p.PanelType = PanelTypeEnum.Sash).SashRatio, 6)
-        Assert.All(panelsOf("Style S(9").Where(Function(p) p.PanelType = PanelTypeEnum.HBar OrElse p.PanelType = PanelTypeEnum.VBar), Sub(p) Assert.True(p.YPos >= 0.5))
+        Assert.All(panelsOf("Style S9").Where(Function(p) p.PanelType = PanelTypeEnum.HBar OrElse p.PanelType = PanelTypeEnum.VBar), Sub(p) Assert.True(p.YPos >= 0.5))
 
         ' Style S14: three sashes, the centre one CentreWidth wide, parted by two coupling bars.
         Dim data14 = GetCatalogueWindow("Style S14").GetWindowData()

@@ -167,7 +167,7 @@ Partial Public Class WindowDefFactory
     End Function
 
     Private Shared Function InitStyleS09() As WindowDef
-        Dim paraWin As New WindowDef("Style S(9",
+        Dim paraWin As New WindowDef("Style S9",
                                      WindowTypeEnum.Standard,
                                      ParametricWindowElevationStyleEnum.SashHalfGeorgian,
                                      WindowDef.WindowGroupEnum.SingleSash,
