@@ -300,6 +300,7 @@ Namespace Parametrics
                 .Popularity = 60
             }
             wd.SetTransomHeightCalculationMode(TransomHeightCalculationModeEnum.HalfHeight)
+            wd.CalculateCalculatedParameters()
             Return wd
         End Function
 
