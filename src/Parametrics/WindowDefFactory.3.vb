@@ -75,6 +75,7 @@ Partial Public Class WindowDefFactory
 		InitStyle049.SetTransomHeightCalculationMode(TransomHeightCalculationModeEnum.HalfHeight)
 		InitStyle049.Description = "Right hand top hung over right hand side opener next to double fixed lights"
 		InitStyle049.Popularity = 60
+		InitStyle049.CalculateCalculatedParameters()
 	End Function
 
 
