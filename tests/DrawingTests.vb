@@ -178,6 +178,32 @@ Public Class DrawingTests
         Assert.Null(ParametericToSvgRenderer.GetParametricFromEmbeddedResource("GARTERO.Shared.NoSuchSymbol.xml"))
     End Sub
 
+    Private Const ArraySymbol As String =
+"<PARAMETRIC><PARAMETERS>
+<P ID=""1"" NAME=""WIDTH"" DEFVAL=""800"" PTYPE=""0"" INUSE=""0""/>
+<P ID=""2"" NAME=""HEIGHT"" DEFVAL=""100"" PTYPE=""0"" INUSE=""0""/>
+<P ID=""3"" NAME=""ANGLE"" DEFVAL=""0"" PTYPE=""5"" INUSE=""0"" OPT1=""3"" FIRST=""0.5""/>
+</PARAMETERS><POINTS>
+<P ID=""1"" PTYPE=""0""/>
+<P ID=""2"" PTYPE=""1"" VAR1=""1"" VAR3=""#2""/>
+</POINTS><ENTITIES>
+<E ID=""1"" ETYPE=""0"" LWEIGHT=""0"" LTSCALE=""0"" COLOUR=""0"" LAYER=""0"" VAR1=""1"" VAR2=""2""/>
+<E ID=""2"" ETYPE=""8"" LWEIGHT=""0"" LTSCALE=""0"" COLOUR=""0"" LAYER=""0"" ENTITIES=""1|"" NUMX=""3"" NUMY=""1"" NUMZ=""1"" SPACINGX=""ANGLE"" SPACINGY=""0"" SPACINGZ=""0""/>
+</ENTITIES></PARAMETRIC>"
+
+    ''' <summary>
+    ''' An array of three copies of a vertical line, spaced by the arc sine of 0.5 in degrees, so
+    ''' the copies stand 30 and 60 to the right of the line.
+    ''' </summary>
+    <Fact>
+    Public Sub RectArray_DrawsEachCopyOneSpacingOn_ArcSineInDegrees()
+        Dim p = Parametrics.CAD.Parametric.LoadXml(ArraySymbol)
+        Dim doc = Load(ParametericToSvgRenderer.GetSvg(800, 100, p, False))
+        Assert.Equal(30, CDbl(p.Parameters.Single(Function(x) x.Name = "ANGLE").Value), 6)
+        Dim group = Elements(doc, "g").Single(Function(g) g.GetAttribute("class") = "elementEntitiesGroup")
+        Assert.Equal({"M400,100L400,0", "M430,100L430,0", "M460,100L460,0"}, group.ChildNodes.OfType(Of XmlElement)().Select(Function(e) e.GetAttribute("d")))
+    End Sub
+
     <Fact>
     Public Sub RoofLanternElevation_FrontShowsWidth_RotatedShowsLength()
         Dim rl = RoofLanternDefFactory.GetRoofLanternDefs().First(Function(x) x.RoofLanternType = RoofLanternDef.RoofLanternTypeEnum.CrystalStyle3With2Supports)

@@ -17,6 +17,10 @@ Public Class FrameDefTests
         Assert.Equal(windows.Count, windows.Select(Function(w) w.LibraryId).Distinct().Count())
         For Each w In windows
             Assert.True(w.Validate().IsValid, w.Name)
+            ' Each def comes with its derived parameters already worked out.
+            Dim derived = {w.LeftWidth, w.OpenerWidth, w.OpenerHeight, w.TopHeight}.Where(Function(x) x IsNot Nothing).Select(Function(x) x.Value).ToList()
+            w.CalculateCalculatedParameters()
+            Assert.Equal({w.LeftWidth, w.OpenerWidth, w.OpenerHeight, w.TopHeight}.Where(Function(x) x IsNot Nothing).Select(Function(x) x.Value), derived)
             Assert.Equal(WindowDefFactory.GetUvaluesForWindow(w.WindowStyle, False), w.SupportedGlazing)
         Next
         Assert.All(WindowDefFactory.GetSashWindowDefs(), Sub(w) Assert.Equal(WindowDef.WindowStyleEnum.Sash, w.WindowStyle))
@@ -112,13 +116,22 @@ Public Class FrameDefTests
     End Sub
 
     <Fact>
-    Public Sub WindowDef_WidthOverMaximum_IsInvalid()
+    Public Sub WindowAndDoorDefs_OutOfRangeParameters_AreInvalid()
         Dim wd = WindowDefFactory.GetStandardWindowDefs().First()
         Assert.True(wd.Validate().IsValid)
         wd.Width.Value = wd.Width.MaxValue + 1
         Dim result = wd.Validate()
         Assert.False(result.IsValid)
         Assert.Equal($"{wd.Width.Label} must be between {wd.Width.MinValue} and {wd.Width.MaxValue}.", result.ErrorMessages.Single())
+
+        Dim mullion = WindowDefFactory.GetStandardWindowDefs().Single(Function(x) x.Name = "Style 2")
+        mullion.MullionOffset.Value = 5000
+        mullion.OpenerOverlap.Value = 30
+        Assert.Equal({"Mullion Offset must be between 400 and 2000.", "Opener Overlap must be between 0 and 25."}, mullion.Validate().ErrorMessages)
+
+        Dim door = DoorDefFactory.GetDoorDefs().First()
+        door.OpenerOverlap.Value = 200
+        Assert.Equal("Opener Overlap must be between 0 and 150.", door.Validate().ErrorMessages.Single())
     End Sub
 
     <Fact>
@@ -269,6 +282,8 @@ Public Class FrameDefTests
         Assert.Equal(dd.LibraryId, dd2.LibraryId)
         Assert.Equal(dd.Material, dd2.Material)
         Assert.Equal(dd.GetSymbolName(), dd2.GetSymbolName())
+        dd.ParametricDoorElevationStyle = ParametricDoorElevationStyleEnum.GarageDoorPanelledGlazed
+        Assert.Equal("GarageDoorPanelledGlazed", DoorDef.GetDoorDefFromBase64(dd.GetDoorDefBase64()).ParametricDoorElevationStyle.ToString())
 
         Dim rl = RoofLanternDefFactory.GetRoofLanternDefs().First()
         rl.Length.Value = rl.Length.Value + 10
