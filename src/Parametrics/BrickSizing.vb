@@ -127,10 +127,10 @@ Public Class BrickSizing
         Select Case condition
 
             Case BrickSizingCondition.BrickPlus2Joints
-                brickHeight4 -= CDbl(MortarJointSize * 1)
+                brickHeight4 -= MortarJointSize * 1
             Case BrickSizingCondition.BricksPlus1Joint
             Case BrickSizingCondition.BrickWithNoJoint
-                brickHeight4 += CDbl(MortarJointSize * 1)
+                brickHeight4 += MortarJointSize * 1
             Case Else
                 Throw New NotImplementedException($"No case for {condition}")
         End Select

@@ -176,8 +176,8 @@ Namespace Parametrics
                             'Var3 - Angle (degs)
 
                             Dim pt1 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(pt.Var1)
-                            Dim dist As Double = CDbl(parametric.GetIDValue(pt.Var2))
-                            Dim ang As Double = CDbl(parametric.GetIDValue(pt.Var3))
+                            Dim dist As Double = parametric.GetIDValue(pt.Var2)
+                            Dim ang As Double = parametric.GetIDValue(pt.Var3)
                             pt1 = CDLPolar(pt1, DegsToRad * ang, dist)
                             ptResults.Add(pt.ID, pt1)
 
@@ -195,7 +195,7 @@ Namespace Parametrics
                             ' fract 0.5 gives the true midpoint, 0 gives pt1 and 1 gives pt2;
                             ' values outside 0 to 1 extrapolate along the line. Example: pt1
                             ' (0,0), pt2 (200,100) and fract 0.25 give (50,25).
-                            Dim fract As Double = CDbl(parametric.GetIDValue(pt.Var3))
+                            Dim fract As Double = parametric.GetIDValue(pt.Var3)
                             Dim x As Double = pt2.X - pt1.X
                             Dim y As Double = pt2.Y - pt1.Y
                             Dim z As Double = pt2.Z - pt1.Z
@@ -212,7 +212,7 @@ Namespace Parametrics
 
                             Dim pt1 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(pt.Var1)
                             Dim pt2 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(pt.Var2)
-                            Dim dist As Double = CDbl(parametric.GetIDValue(pt.Var3))
+                            Dim dist As Double = parametric.GetIDValue(pt.Var3)
 
                             ' The extension is an absolute length along pt1→pt2, measured in 3D.
                             ' Example: pt1 (0,0,0) and pt2 (300,400,0) give length 500; dist 100
@@ -321,8 +321,8 @@ Namespace Parametrics
                             'Var3 - Angle (degrees)
                             'Var4 - Direction point
 
-                            Dim dist As Double = CDbl(parametric.GetIDValue(pt.Var2))
-                            Dim ang As Double = CDbl(parametric.GetIDValue(pt.Var3))
+                            Dim dist As Double = parametric.GetIDValue(pt.Var2)
+                            Dim ang As Double = parametric.GetIDValue(pt.Var3)
                             Dim ptBase As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var1))
                             Dim ptDir As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var4))
 
@@ -400,9 +400,9 @@ Namespace Parametrics
                             'Var3 - Y translation
                             'Var4 - Z translation
 
-                            Dim xi As Double = CDbl(parametric.GetIDValue(pt.Var2))
-                            Dim yi As Double = CDbl(parametric.GetIDValue(pt.Var3))
-                            Dim zi As Double = CDbl(parametric.GetIDValue(pt.Var4))
+                            Dim xi As Double = parametric.GetIDValue(pt.Var2)
+                            Dim yi As Double = parametric.GetIDValue(pt.Var3)
+                            Dim zi As Double = parametric.GetIDValue(pt.Var4)
                             Dim pt1 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var1))
                             pt1.X += xi
                             pt1.Y += yi
@@ -412,9 +412,9 @@ Namespace Parametrics
 
                         Case PointTypeEnum.Type22
 
-                            Dim dist As Double = CDbl(parametric.GetIDValue(pt.Var2))       'distance
-                            Dim angXY As Double = CDbl(parametric.GetIDValue(pt.Var3))      'angle in xy plane from ucs x axis
-                            Dim angZ As Double = CDbl(parametric.GetIDValue(pt.Var4))       'angle from xy plane
+                            Dim dist As Double = parametric.GetIDValue(pt.Var2)       'distance
+                            Dim angXY As Double = parametric.GetIDValue(pt.Var3)      'angle in xy plane from ucs x axis
+                            Dim angZ As Double = parametric.GetIDValue(pt.Var4)       'angle from xy plane
                             Dim p0 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var1))
                             ' The distance is split into a planar part, dist·cos(angZ), and a
                             ' height, dist·sin(angZ). Z is set to that height, not added to p0.Z.
@@ -453,7 +453,7 @@ Namespace Parametrics
                             'Var7 - L2P1
                             'Var8 - L2P2
 
-                            Dim ival As Double = CDbl(parametric.GetIDValue(pt.Var1))
+                            Dim ival As Double = parametric.GetIDValue(pt.Var1)
                             Dim ptRequire As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var2))
                             Dim ptGive1 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var3))
                             Dim LineP1 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var6))
@@ -492,7 +492,7 @@ Namespace Parametrics
                             'Var7 - L2P1
                             'Var8 - L2P2
 
-                            Dim ival As Double = CDbl(parametric.GetIDValue(pt.Var1))
+                            Dim ival As Double = parametric.GetIDValue(pt.Var1)
                             Dim ptRequire As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var2))
                             Dim ptGive1 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var3))
                             Dim LineP1 As GARTERO.Shared.Parametrics.CAD.PointR = ptResults.Item(CInt(pt.Var6))

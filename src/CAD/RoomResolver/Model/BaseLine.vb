@@ -194,7 +194,7 @@ Namespace CAD.RoomResolver.Model
         ''' factor of 10 is stored as 25.
         ''' </summary>
         Public Sub Add(ByVal externalId As Integer, ByVal startX As Double, ByVal startY As Double, ByVal endX As Double, ByVal endY As Double, ByVal externalSide As ExternalSideEnum, ByVal validSide As ValidSidesEnum, ByVal scaleFactor As Double)
-            Dim line As New LineExt(externalId, CDbl(startX * scaleFactor), CDbl(startY * scaleFactor), CDbl(endX * scaleFactor), CDbl(endY * scaleFactor), externalSide, validSide)
+            Dim line As New LineExt(externalId, startX * scaleFactor, startY * scaleFactor, endX * scaleFactor, endY * scaleFactor, externalSide, validSide)
             line.ID = _nextLineindex
             _nextLineindex += 1
             Lines.Add(line)
