@@ -53,7 +53,6 @@ Public Class TrimLines
     ''' </summary>
     Public Shared Sub TrimLine(ByVal poly As IPoly, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal trimMode As TrimModeEnum, ByRef lines As List(Of Line), Optional ByVal precision As Double = 0.00001)
 
-        Dim ptsInside As New List(Of Point2D)
         Dim pt1 As New Point2D(x1, y1)
         Dim pt2 As New Point2D(x2, y2)
         Dim li As New Line(pt1, pt2)

@@ -840,11 +840,9 @@ Namespace Parametrics
             End If
 
             Dim parapetHeight As Double = 20
-            Dim parapetHalfHeight As Double = parapetHeight / 2
             Dim extentX As Double = roofLanternDef.Width.Value
             Dim extentY As Double = roofLanternDef.Length.Value
             Dim frameThickness As Double = roofLanternDef.FrameThickness.Value
-            Dim ridgeCapThickness As Double = roofLanternDef.RidgeThickness.Value
             Dim crystalFillAngle As Double = 20 * DegsToRad
             Dim ridgeHalfThickness As Double = frameThickness / 2
             Dim extentYHalf As Double = extentY / 2
@@ -1207,7 +1205,6 @@ Namespace Parametrics
             Dim radius As Double = origin.Distance(pt1)
             Dim segmentAngle As Double = Vec2.GetAngleInDegrees(vStart, vEnd) / segments
             Dim startAngle As Double = vStart.AngleFromXAxisInDegrees
-            Dim endAngle As Double = vEnd.AngleFromXAxisInDegrees
             Dim listOfPoints As New List(Of Point2D)
             For i As Integer = 0 To segments
                 Dim phi As Double = (startAngle + (i * segmentAngle)) * DegsToRad

@@ -166,7 +166,6 @@ Public Class SvgRenderer
         Dim TL = overallExtents.Centre.ToTranslateX(-sizeX / 2.0)
         Dim TR = overallExtents.Centre.ToTranslateX(sizeX / 2.0)
 
-        Dim oo2 = data.JambWidth / 2
         DrawRect(mainGroup, 0, jambYPos, data.JambWidth, data.JambDepth, CDbl(borderThickness), borderStrokeColor, bifoldDoorFillColor)
         DrawRect(mainGroup, sizeX - data.JambWidth, jambYPos, data.JambWidth, data.JambDepth, CDbl(borderThickness), borderStrokeColor, bifoldDoorFillColor)
 
@@ -355,7 +354,6 @@ Public Class SvgRenderer
         DrawLine(outerFrameGroup, translation.ToTranslateY(data.OuterSillThickness), translation.ToTranslateXY(sizeX, data.OuterSillThickness), appearance.FrameThickness, appearance.FrameStrokeColor, 1, sizeY)
 
 
-        Dim sashCoupledBarThickness = ((data.SashCoupledBarThickness - appearance.FrameThickness * 2) / 2)
 
 
         'Adjust for outerFrame
@@ -386,7 +384,6 @@ Public Class SvgRenderer
         ' Half a jamb. It is used as the lap at shared edges, as half the sash meeting gap and as
         ' the bar nudge distance.
         Dim openerOverlapLeftRight = data.JambWidth / 2
-        Dim openerOverlapTopBottom = data.MullionThickness / 2
 
         Dim barThickness = data.BarThickness
 

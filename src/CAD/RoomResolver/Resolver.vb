@@ -216,7 +216,6 @@ Namespace CAD.RoomResolver
             Dim isOddRow As Boolean = False
             Dim isStaggeredRow As Boolean = False
             Dim xOffset As Double = ResolveAllSpacing / 2
-            Dim yOffset As Double = ResolveAllSpacing / 4
             Do
                 If extY > topMargin.Value Then
                     isBottomMarginHit = True

@@ -128,8 +128,6 @@ Public Class Calcs
             ' dblT is the parameter along P1->P2. The result is where the infinite lines meet and
             ' may lie outside either segment.
             Dim dblT As Double = dblTTop / dblBottom
-            ' not needed
-            Dim dblU As Double = dblUTop / dblBottom
             p5 = New PointR(
             P1.X + dblT * (P2.X - P1.X),
             P1.Y + dblT * (P2.Y - P1.Y))

@@ -370,7 +370,6 @@ Namespace CAD.RoomResolver.Model
                                         'Check if any part of line1 or line2 lies on the other (No point is exactly at the end of the other)
                                         If start1On2 OrElse end1On2 Then
                                             Dim start2On1 As Boolean = line2.IsPointOnLine(line1.Start, 1)
-                                            Dim end2On1 As Boolean = line2.IsPointOnLine(line1.End, 1)
                                             If start1On2 Then
                                                 ' line1 already counts on both sides, so line2 is
                                                 ' cut back to the end of line1 that lies inside it.
