@@ -8,7 +8,7 @@ Partial Public Class WindowPanelTests
 
     ''' <summary>
     ''' Openers hinged left, right, top, bottom and tilt-and-turn for each style of
-    ''' WindowDefFactory.vb; the other factory files' styles stand in WindowPanelTests.FactoryN.vb.
+    ''' WindowDefFactory.vb; the other factory files' styles stand in the WindowPanelTests.Styles*.vb files.
     ''' </summary>
     Private Shared ReadOnly HingeSides As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
         {ParametricWindowElevationStyleEnum.Standard, {0, 0, 0, 0, 0}},
@@ -75,7 +75,7 @@ Partial Public Class WindowPanelTests
         Assert.NotNull(info)
         Assert.Equal(openers.Count, info.TotalNumberOfOpeners)
         ' Openers hang on the side that the style's name and description give.
-        Dim hinges = HingeSides.Concat(HingeSidesOfFactory2).Concat(HingeSidesOfFactory3).Concat(HingeSidesOfFactory4).Concat(HingeSidesOfFactory5).Concat(HingeSidesOfFactory6And7).ToDictionary(Function(x) x.Key, Function(x) x.Value)
+        Dim hinges = HingeSides.Concat(HingeSidesOfStyles021To046).Concat(HingeSidesOfStyles047To072).Concat(HingeSidesOfStyles073To109).Concat(HingeSidesOfStyles111To138).Concat(HingeSidesOfStyles139To900AndSash).ToDictionary(Function(x) x.Key, Function(x) x.Value)
         Assert.True(hinges.ContainsKey(wd.ParametricWindowElevationStyle), $"{style}: no expected hinge sides")
         Assert.Equal(hinges(wd.ParametricWindowElevationStyle), {info.LeftOpeners, info.RightOpeners, info.TopOpeners, info.BottomOpeners, info.TiltAndTurnOpeners})
         Assert.True(info.Area > 0)

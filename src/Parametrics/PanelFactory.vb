@@ -122,7 +122,7 @@ Partial Public Class PanelFactory
         panels.Add(New WindowPanel(PanelTypeEnum.Fixed, 0.5, bottomHeight / 2, 1, bottomHeight))
       #End Region
 
-      #Region "Styles of WindowDefFactory.2.vb"
+      #Region "Styles of WindowDefFactory.Styles021To046.vb"
       ' Cruciform transom: four equal fixed lights. The style carries no width or height parameter.
       Case ParametricWindowElevationStyleEnum.TwoByTwo
         For Each x As Double In {0.25, 0.75}
@@ -315,7 +315,7 @@ Partial Public Class PanelFactory
 
       ' ---- separator: keep each factory file's styles in its own region ----
 
-      #Region "Styles of WindowDefFactory.3.vb"
+      #Region "Styles of WindowDefFactory.Styles047To072.vb"
       ' Two by two: OpenerWidth is the width of the column of the top hung opener (the left column
       ' where both columns open alike), OpenerHeight the height of the top row.
       Case ParametricWindowElevationStyleEnum.Casement2TopOpenersTopHungTwoFixedLower,
@@ -538,7 +538,7 @@ Partial Public Class PanelFactory
 
       ' ---- separator: keep each factory file's styles in its own region ----
 
-      #Region "Styles of WindowDefFactory.4.vb"
+      #Region "Styles of WindowDefFactory.Styles073To109.vb"
       ' One row of four columns: LeftWidth and RightWidth are the outer columns and the two centre
       ' columns share the rest. The side openers are the outer panes.
       Case ParametricWindowElevationStyleEnum.CasementFourHorizontalPanes,
@@ -811,7 +811,7 @@ Partial Public Class PanelFactory
 
       ' ---- separator: keep each factory file's styles in its own region ----
 
-      #Region "Styles of WindowDefFactory.5.vb"
+      #Region "Styles of WindowDefFactory.Styles111To138.vb"
       ' Four columns (LeftWidth, two centre columns sharing the rest, RightWidth) or, for the styles
       ' with a CentreWidth, five (LeftWidth, rest, CentreWidth, rest, RightWidth). Rows from the top:
       ' TopHeight where the style has one, then the rest, then BottomHeight where it has one. The
@@ -1032,7 +1032,7 @@ Partial Public Class PanelFactory
 
       ' ---- separator: keep each factory file's styles in its own region ----
 
-      #Region "Styles of WindowDefFactory.6.vb and WindowDefFactory.7.vb"
+      #Region "Styles of WindowDefFactory.Styles139To900.vb and WindowDefFactory.SashStyles.vb"
       ' Three by three: LeftWidth and RightWidth are the side columns, TopHeight and BottomHeight
       ' the top and bottom rows; the centre column and middle row take the rest. Panes run left to
       ' right along the top row, then the middle row, then the bottom row.

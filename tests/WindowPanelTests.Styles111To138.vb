@@ -4,9 +4,9 @@ Partial Public Class WindowPanelTests
 
     ''' <summary>
     ''' Openers hinged left, right, top, bottom and tilt-and-turn for each style of
-    ''' WindowDefFactory.5.vb.
+    ''' WindowDefFactory.Styles111To138.vb.
     ''' </summary>
-    Private Shared ReadOnly HingeSidesOfFactory5 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
+    Private Shared ReadOnly HingeSidesOfStyles111To138 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
         {ParametricWindowElevationStyleEnum.CasementFourHorizontalOpenersTopHung, {0, 0, 4, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementTopLeftOpenerTopHungOneFixedLower, {0, 0, 1, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementTopRightOpenerTopHungOneFixedLower, {0, 0, 1, 0, 0}},

@@ -4,9 +4,9 @@ Partial Public Class WindowPanelTests
 
     ''' <summary>
     ''' Openers hinged left, right, top, bottom and tilt-and-turn for each style of
-    ''' WindowDefFactory.4.vb.
+    ''' WindowDefFactory.Styles073To109.vb.
     ''' </summary>
-    Private Shared ReadOnly HingeSidesOfFactory4 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
+    Private Shared ReadOnly HingeSidesOfStyles073To109 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
         {ParametricWindowElevationStyleEnum.CasementThreeHorizontalTopPanesCentrePaneTopHungOneLowerPane, {0, 0, 1, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementSideOpenersTwoVerticalCentrePanels, {1, 1, 0, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementSixPanesBottomSideOpenersAndTopSideOpenersTopHung, {1, 1, 2, 0, 0}},

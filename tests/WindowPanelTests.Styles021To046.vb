@@ -4,9 +4,9 @@ Partial Public Class WindowPanelTests
 
     ''' <summary>
     ''' Openers hinged left, right, top, bottom and tilt-and-turn for each style of
-    ''' WindowDefFactory.2.vb.
+    ''' WindowDefFactory.Styles021To046.vb.
     ''' </summary>
-    Private Shared ReadOnly HingeSidesOfFactory2 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
+    Private Shared ReadOnly HingeSidesOfStyles021To046 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
         {ParametricWindowElevationStyleEnum.TwoByTwo, {0, 0, 0, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementRightOpenerTop, {0, 0, 1, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementLeftOpenerTop, {0, 0, 1, 0, 0}},
@@ -46,7 +46,7 @@ Partial Public Class WindowPanelTests
     ''' the column of the opener the name gives first (in style 36 the full height side hung one).
     ''' </summary>
     <Fact>
-    Public Sub Factory2Windows_ParametersPlaceTransomAndMullion()
+    Public Sub Styles021To046_ParametersPlaceTransomAndMullion()
         Dim layout = Function(name As String)
                          Dim wd = GetCatalogueWindow(name)
                          wd.Width.Value = 1000

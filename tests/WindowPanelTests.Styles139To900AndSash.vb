@@ -4,9 +4,9 @@ Partial Public Class WindowPanelTests
 
     ''' <summary>
     ''' Openers hinged left, right, top, bottom and tilt-and-turn for each style of
-    ''' WindowDefFactory.6 and WindowDefFactory.7.vb.
+    ''' WindowDefFactory.Styles139To900.vb and WindowDefFactory.SashStyles.vb.
     ''' </summary>
-    Private Shared ReadOnly HingeSidesOfFactory6And7 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
+    Private Shared ReadOnly HingeSidesOfStyles139To900AndSash As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
         {ParametricWindowElevationStyleEnum.CasementNinePanes, {0, 0, 0, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementNinePanesTopCentreTopHung, {0, 0, 1, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementTwoHorizontalByThreeVerticalPanes, {0, 0, 0, 0, 0}},
@@ -55,7 +55,7 @@ Partial Public Class WindowPanelTests
     ''' its ratio, and coupled sashes are parted by bars SashCoupledBarThickness wide.
     ''' </summary>
     <Fact>
-    Public Sub BarsSashRatiosAndCoupledSashesOfFactory6And7()
+    Public Sub BarsSashRatiosAndCoupledSashesOfStyles139To900AndSash()
         Dim panelsOf = Function(name As String) PanelFactory.GetWindowPanels(GetCatalogueWindow(name).GetWindowData())
 
         ' Style 140: the bar crosses the right hand side opener at the top opener's transom.

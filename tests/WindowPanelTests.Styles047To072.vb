@@ -4,9 +4,9 @@ Partial Public Class WindowPanelTests
 
     ''' <summary>
     ''' Openers hinged left, right, top, bottom and tilt-and-turn for each style of
-    ''' WindowDefFactory.3.vb.
+    ''' WindowDefFactory.Styles047To072.vb.
     ''' </summary>
-    Private Shared ReadOnly HingeSidesOfFactory3 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
+    Private Shared ReadOnly HingeSidesOfStyles047To072 As New Dictionary(Of ParametricWindowElevationStyleEnum, Integer()) From {
         {ParametricWindowElevationStyleEnum.Casement2TopOpenersTopHungTwoFixedLower, {0, 0, 2, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementQuadTopLeftTopHungOpenerBottomLeftLeftHungOpener, {1, 0, 1, 0, 0}},
         {ParametricWindowElevationStyleEnum.CasementQuadTopRightTopHungOpenerBottomRightRightHungOpener, {0, 1, 1, 0, 0}},
