@@ -324,7 +324,7 @@ Namespace Parametrics
         Public Shared Function GetStandardOpeningHeightsForDoorGroup(ByVal doorGroup As DoorDef.DoorGroupEnum, ByVal material As FrameMaterialEnum, ByVal toleranceForTimberCompositeDoors As Double) As IEnumerable(Of Double)
 
             Dim heights As IEnumerable(Of Double)
-            If IsDoorGroupCoomposite(doorGroup) Then
+            If IsDoorGroupComposite(doorGroup) Then
                 If material = FrameMaterialEnum.Hardwood OrElse material = FrameMaterialEnum.Softwood Then
                     heights = {1981 + toleranceForTimberCompositeDoors, 2032 + toleranceForTimberCompositeDoors}
                 Else
@@ -354,7 +354,7 @@ Namespace Parametrics
         Public Shared Function GetStandardOpeningWidthsForDoorGroup(ByVal doorGroup As DoorDef.DoorGroupEnum, ByVal material As FrameMaterialEnum, ByVal toleranceForTimberCompositeDoors As Double) As IEnumerable(Of Double)
 
             Dim widths As IEnumerable(Of Double)
-            If IsDoorGroupCoomposite(doorGroup) Then
+            If IsDoorGroupComposite(doorGroup) Then
                 If material = FrameMaterialEnum.Hardwood OrElse material = FrameMaterialEnum.Softwood Then
                     widths = {762 + toleranceForTimberCompositeDoors,
                               813 + toleranceForTimberCompositeDoors,
@@ -648,7 +648,7 @@ Namespace Parametrics
         ''' Only 2, 3 and 4 panes map to a group. Any other count throws NotImplementedException,
         ''' which aborts the whole catalogue or group build that called it.
         ''' </summary>
-        Private Shared Function GetSlidingPationDoorGroup(ByVal panes As Integer) As DoorDef.DoorGroupEnum
+        Private Shared Function GetSlidingPatioDoorGroup(ByVal panes As Integer) As DoorDef.DoorGroupEnum
             Select Case panes
                 Case 2
                     Return DoorDef.DoorGroupEnum.SlidingPatio2Panes
@@ -1243,7 +1243,7 @@ Namespace Parametrics
 
             ' The name carries only the total pane count, so all four three-pane catalogue entries
             ' are named "Style 3". Description and LibraryId are what tell them apart.
-            Dim datum = New DoorDef($"Style {panes}", DoorDef.DoorStyleEnum.Patio, doorType, ParametricDoorElevationStyleEnum.Sliding, width, height, GetSlidingPationDoorGroup(panes), _patioDoorMaterials, _standardDoorGlazing, leftPanes, rightPanes)
+            Dim datum = New DoorDef($"Style {panes}", DoorDef.DoorStyleEnum.Patio, doorType, ParametricDoorElevationStyleEnum.Sliding, width, height, GetSlidingPatioDoorGroup(panes), _patioDoorMaterials, _standardDoorGlazing, leftPanes, rightPanes)
             datum.Description = label
             datum.FrameStyleNameForCosting = frameStyleNameForCosting
             datum.LibraryId = libraryId
@@ -1272,7 +1272,7 @@ Namespace Parametrics
             Return datum
         End Function
 
-        Private Shared Function IsDoorGroupCoomposite(ByVal doorGroup As DoorDef.DoorGroupEnum) As Boolean
+        Private Shared Function IsDoorGroupComposite(ByVal doorGroup As DoorDef.DoorGroupEnum) As Boolean
             ' Composite membership comes from the enum member's name. Any DoorDef.DoorGroupEnum
             ' member whose name contains "composite", in any letter case, counts, e.g.
             ' Composite_Stable. Renaming a member, or adding a non-composite member with that word
