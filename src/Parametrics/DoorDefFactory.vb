@@ -369,7 +369,7 @@ Namespace Parametrics
                     Case DoorDef.DoorGroupEnum.Bifold2Panes
                         widths = {1650.0, 1800.0, 1950.0}
                     Case DoorDef.DoorGroupEnum.Bifold3Panes
-                        widths = {2400.0, 2700.0, DoorPanelMaxHeight}
+                        widths = {2400.0, 2700.0, 3000.0}
                     Case DoorDef.DoorGroupEnum.Bifold4Panes
                         widths = {3300.0, 3600.0, 3900.0}
                     Case DoorDef.DoorGroupEnum.Bifold5Panes
@@ -377,31 +377,31 @@ Namespace Parametrics
                     Case DoorDef.DoorGroupEnum.Bifold6Panes
                         widths = {4800.0, 5100.0, 5400.0, 5700.0, 6000.0}
                     Case DoorDef.DoorGroupEnum.French
-                        widths = {1200.0, DoorPanelMinHeight, 1800.0}
+                        widths = {1200.0, 1500.0, 1800.0}
                     Case DoorDef.DoorGroupEnum.FrenchWithSidelightLeft
-                        widths = {DoorDefaultHeight, 2400.0, 2700.0}
+                        widths = {2100.0, 2400.0, 2700.0}
                     Case DoorDef.DoorGroupEnum.FrenchWithSidelightRight
-                        widths = {DoorDefaultHeight, 2400.0, 2700.0}
+                        widths = {2100.0, 2400.0, 2700.0}
                     Case DoorDef.DoorGroupEnum.FrenchWithSidelights
-                        widths = {DoorDefaultHeight, 2400.0, 2700.0}
+                        widths = {2100.0, 2400.0, 2700.0}
                     Case DoorDef.DoorGroupEnum.FrenchWithToplight
-                        widths = {1200.0, DoorPanelMinHeight, 1800.0}
+                        widths = {1200.0, 1500.0, 1800.0}
                     Case DoorDef.DoorGroupEnum.SinglePanelGlassDoor
                         widths = {900.0}
                     Case DoorDef.DoorGroupEnum.SinglePanelGlassDoorWithSidelightLeft
-                        widths = {1200.0, DoorPanelMinHeight, 1800.0}
+                        widths = {1200.0, 1500.0, 1800.0}
                     Case DoorDef.DoorGroupEnum.SinglePanelGlassDoorWithSidelightRight
-                        widths = {1200.0, DoorPanelMinHeight, 1800.0}
+                        widths = {1200.0, 1500.0, 1800.0}
                     Case DoorDef.DoorGroupEnum.SinglePanelGlassDoorWithSidelights
-                        widths = {1200.0, DoorPanelMinHeight, 1800.0}
+                        widths = {1200.0, 1500.0, 1800.0}
                     Case DoorDef.DoorGroupEnum.SinglePanelGlassDoorWithToplight
                         widths = {900.0}
                     Case DoorDef.DoorGroupEnum.SlidingPatio2Panes
-                        widths = {DoorPanelMinHeight, 1800.0, DoorDefaultHeight, 2400.0, 2700.0}
+                        widths = {1500.0, 1800.0, 2100.0, 2400.0, 2700.0}
                     Case DoorDef.DoorGroupEnum.SlidingPatio3Panes
-                        widths = {2400.0, 2700.0, DoorPanelMaxHeight, 3300.0, 3600.0, 3900.0, 4200.0}
+                        widths = {2400.0, 2700.0, 3000.0, 3300.0, 3600.0, 3900.0, 4200.0}
                     Case DoorDef.DoorGroupEnum.SlidingPatio4Panes
-                        widths = {DoorPanelMaxHeight, 3300.0, 3600.0, 3900.0, 4200.0, 4500.0, 4800.0, 5100.0, 5400.0}
+                        widths = {3000.0, 3300.0, 3600.0, 3900.0, 4200.0, 4500.0, 4800.0, 5100.0, 5400.0}
                     Case Else
                         ' Groups not listed get an empty sequence rather than an exception, so
                         ' callers must cope with there being no standard widths.
@@ -776,7 +776,7 @@ Namespace Parametrics
         End Function
 
         Private Shared Function InitFrenchDoorWithLeftSidelight() As DoorDef
-            Dim width As New WidthParameter(DoorDefaultHeight, 700, 4000, "Frame Width")
+            Dim width As New WidthParameter(2100, 700, 4000, "Frame Width")
             Dim height As New HeightParameter(DoorDefaultHeight, DoorPanelMinHeight, DoorPanelMaxHeight, "Frame Height")
 
             Dim label = "French door with left sidelight"
@@ -793,7 +793,7 @@ Namespace Parametrics
         End Function
 
         Private Shared Function InitFrenchDoorWithLeftSidelightAndBars() As DoorDef
-            Dim width As New WidthParameter(DoorDefaultHeight, 700, 4000, "Frame Width")
+            Dim width As New WidthParameter(2100, 700, 4000, "Frame Width")
             Dim height As New HeightParameter(DoorDefaultHeight, DoorPanelMinHeight, DoorPanelMaxHeight, "Frame Height")
 
             Dim label = "French door with left sidelight and midrail"
@@ -810,7 +810,7 @@ Namespace Parametrics
         End Function
 
         Private Shared Function InitFrenchDoorWithRightSidelight() As DoorDef
-            Dim width As New WidthParameter(DoorDefaultHeight, 700, 4000, "Frame Width")
+            Dim width As New WidthParameter(2100, 700, 4000, "Frame Width")
             Dim height As New HeightParameter(DoorDefaultHeight, DoorPanelMinHeight, DoorPanelMaxHeight, "Frame Height")
 
             Dim label = "French door with right sidelight"
@@ -825,7 +825,7 @@ Namespace Parametrics
         End Function
 
         Private Shared Function InitFrenchDoorWithRightSidelightAndBars() As DoorDef
-            Dim width As New WidthParameter(DoorDefaultHeight, 700, 4000, "Frame Width")
+            Dim width As New WidthParameter(2100, 700, 4000, "Frame Width")
             Dim height As New HeightParameter(DoorDefaultHeight, DoorPanelMinHeight, DoorPanelMaxHeight, "Frame Height")
 
             Dim label = "French door with right sidelight and midrail"
@@ -1068,7 +1068,7 @@ Namespace Parametrics
         End Function
 
         Private Shared Function InitSinglePanelGlassDoorLeftWithLeftSidelight() As DoorDef
-            Dim width As New WidthParameter(DoorPanelMinHeight, 700, 4000, "Frame Width")
+            Dim width As New WidthParameter(1500, 700, 4000, "Frame Width")
             Dim height As New HeightParameter(DoorDefaultHeight, DoorPanelMinHeight, DoorPanelMaxHeight, "Frame Height")
 
             Dim label = "Left hung door with left sidelight"
@@ -1084,7 +1084,7 @@ Namespace Parametrics
         End Function
 
         Private Shared Function InitSinglePanelGlassDoorLeftWithRightSidelight() As DoorDef
-            Dim width As New WidthParameter(DoorPanelMinHeight, 700, 4000, "Frame Width")
+            Dim width As New WidthParameter(1500, 700, 4000, "Frame Width")
             Dim height As New HeightParameter(DoorDefaultHeight, DoorPanelMinHeight, DoorPanelMaxHeight, "Frame Height")
 
             Dim label = "Left hung door with right sidelight"
@@ -1117,7 +1117,7 @@ Namespace Parametrics
         End Function
 
         Private Shared Function InitSinglePanelGlassDoorRightWithLeftSidelight() As DoorDef
-            Dim width As New WidthParameter(DoorPanelMinHeight, 700, 4000, "Frame Width")
+            Dim width As New WidthParameter(1500, 700, 4000, "Frame Width")
             Dim height As New HeightParameter(DoorDefaultHeight, DoorPanelMinHeight, DoorPanelMaxHeight, "Frame Height")
 
             Dim label = "Right hung door with left sidelight"
@@ -1149,7 +1149,7 @@ Namespace Parametrics
         End Function
 
         Private Shared Function InitSinglePanelGlassDoorRightWithRightSidelight() As DoorDef
-            Dim width As New WidthParameter(DoorPanelMinHeight, 700, 4000, "Frame Width")
+            Dim width As New WidthParameter(1500, 700, 4000, "Frame Width")
             Dim height As New HeightParameter(DoorDefaultHeight, DoorPanelMinHeight, DoorPanelMaxHeight, "Frame Height")
 
             Dim label = "Right hung door with right sidelight"
