@@ -376,9 +376,8 @@ Namespace Parametrics
             Dim rightWidth As RightWidthParameter = WindowDef.GetRightWidthParameter()
 
             ' This is the one style here that builds its height parameter with its constructor
-            ' instead of a WindowDef.Get factory. The arguments are
-            ' WindowDef.TopOpenerDefaultHeight, 400.0 and 3000.0.
-            Dim topHeight As SideTopHeightParameter = New SideTopHeightParameter(WindowDef.TopOpenerDefaultHeight, 400.0, 3000.0)
+            ' instead of a WindowDef.Get factory.
+            Dim topHeight As SideTopHeightParameter = New SideTopHeightParameter(WindowDef.TopOpenerDefaultHeight, WindowDef.WindowPanelMinHeight, WindowDef.WindowPanelMaxHeight)
 
             Dim wd As WindowDef = New WindowDef("Style 85", WindowTypeEnum.Standard, ParametricWindowElevationStyleEnum.CasementFivePanelLargeCentrePaneUpperSideOpeners, WindowDef.WindowGroupEnum.FivePanesWithDoubleSidePanes, _windowMaterialsExcludingAluminiumClad, _standardWindowGlazing) With {
                 .LeftWidth = leftWidth,
