@@ -18,9 +18,10 @@ Public Class FrameDefTests
         For Each w In windows
             Assert.True(w.Validate().IsValid, w.Name)
             ' Each def comes with its derived parameters already worked out.
-            Dim derived = {w.LeftWidth, w.OpenerWidth, w.OpenerHeight, w.TopHeight}.Where(Function(x) x IsNot Nothing).Select(Function(x) x.Value).ToList()
+            Dim derived = Function() {w.LeftWidth, w.OpenerWidth, w.OpenerHeight, w.TopHeight}.Where(Function(x) x IsNot Nothing).Select(Function(x) x.Value).ToList()
+            Dim asBuilt = derived()
             w.CalculateCalculatedParameters()
-            Assert.Equal({w.LeftWidth, w.OpenerWidth, w.OpenerHeight, w.TopHeight}.Where(Function(x) x IsNot Nothing).Select(Function(x) x.Value), derived)
+            Assert.Equal(derived(), asBuilt)
             Assert.Equal(WindowDefFactory.GetUvaluesForWindow(w.WindowStyle, False), w.SupportedGlazing)
         Next
         Assert.All(WindowDefFactory.GetSashWindowDefs(), Sub(w) Assert.Equal(WindowDef.WindowStyleEnum.Sash, w.WindowStyle))

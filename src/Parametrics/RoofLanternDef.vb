@@ -135,10 +135,6 @@ Namespace Parametrics
 
         ' These can be Nothing after deserialization. When one is missing, the copy keeps the
         ' value its constructor or initialiser set.
-        If Length IsNot Nothing Then
-          .Length = Length.Copy
-        End If
-
         If RidgeThickness IsNot Nothing Then
           .RidgeThickness = RidgeThickness.Copy
         End If
