@@ -62,4 +62,19 @@ Public Class RoomResolverTests
         Next
     End Sub
 
+    ''' <summary>A wall from 0 to 1000 on y = 0 and a second wall from x1 to x2 on the same line, after FixOverlappingSections.</summary>
+    <Fact>
+    Public Sub FixOverlappingSections_WallsSharingAnEndPoint()
+        Dim fixedWalls = Function(x1 As Double, x2 As Double) As String
+                             Dim ls = Walls(False, 0, 0, 1000, 0, x1, 0, x2, 0)
+                             ls.FixOverlappingSections()
+                             Return String.Join(" ", ls.Lines.Select(Function(l) $"{l.Start.X}-{l.End.X}:{l.ValidSide}"))
+                         End Function
+        ' Walls that only touch end to end do not overlap, so both stay as drawn.
+        Assert.Equal("0-1000:Internal -1000-0:Internal", fixedWalls(-1000, 0))
+        ' A wall drawn back over one end counts on both sides there; the rest of the first wall keeps its side.
+        Assert.Equal("600-1000:Internal 600-0:Both", fixedWalls(600, 0))
+        Assert.Equal("0-400:Internal 1000-400:Both", fixedWalls(1000, 400))
+    End Sub
+
 End Class

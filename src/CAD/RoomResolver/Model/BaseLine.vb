@@ -262,7 +262,7 @@ Namespace CAD.RoomResolver.Model
                                     If Not start2EqualsPoint1 Then
                                         start1On2 = line1.IsPointOnLine(line2.Start, 1)
                                     End If
-                                    If Not end1On2 Then
+                                    If Not end2EqualsPoint1 Then
                                         end1On2 = line1.IsPointOnLine(line2.End, 1)
                                     End If
 
@@ -335,7 +335,7 @@ Namespace CAD.RoomResolver.Model
                                             If line1.ValidSide <> line2.ValidSide Then
                                                 line2.ValidSide = ValidSidesEnum.None
                                             Else
-                                                line1.End = line2.Start
+                                                line1.End = line2.End
                                                 line2.ValidSide = ValidSidesEnum.Both
                                             End If
                                         Else
@@ -355,7 +355,7 @@ Namespace CAD.RoomResolver.Model
                                             If line1.ValidSide <> line2.ValidSide Then
                                                 line2.ValidSide = ValidSidesEnum.None
                                             Else
-                                                line1.End = line2.End
+                                                line1.Start = line2.Start
                                                 line2.ValidSide = ValidSidesEnum.Both
                                             End If
                                         Else
