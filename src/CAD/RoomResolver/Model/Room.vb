@@ -41,9 +41,9 @@ Public Class Room
     End Sub
 
     Private Sub Init(ByVal lines As List(Of LineSeg), ByVal joinContinuousSegments As Boolean, ByVal joinContinuousSegmentsAngleTolerance As Double)
-        ' With fewer than three segments no outline is built, and _Lines is left as it was.
-        If lines.Count < 3 Then Exit Sub
+        ' With fewer than three segments no outline is built, and _Lines is left empty.
         _Lines = New List(Of LineSeg)
+        If lines.Count < 3 Then Exit Sub
         Dim prevAngle As Double = 0
         For i = 0 To lines.Count - 1
             Dim line = lines(i)
