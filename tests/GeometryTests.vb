@@ -34,6 +34,9 @@ Public Class GeometryTests
         Assert.True(ln.IsParallel(New Line(10, 3, 0, 3)))
         Assert.True(ln.IsPerp(New Line(2, 1, 2, 9)))
         Assert.True(ln.IsPointOnLine(P(3, 0)))
+        ' Near-horizontal and near-vertical segments: a point at the middle height or offset but well off the line.
+        Assert.False(New Line(0, 0, 100, 5).IsPointOnLine(P(0, 2.5)))
+        Assert.False(New Line(0, 0, 5, 100).IsPointOnLine(P(2.5, 0)))
         Assert.Equal(4, ln.PerpDistance(P(3, 4)), 9)
         Assert.Equal(Math.PI / 2, New Line(0, 0, 0, 5).Angle(), 9)
 
@@ -77,6 +80,9 @@ Public Class GeometryTests
                 Assert.Equal(inside, IsPointInside(pts, pt))
             Next
         Next
+        Dim tooShort As New Room(New List(Of LineSeg))
+        Assert.Equal(0, tooShort.GetArea())
+        Assert.False(tooShort.IsPointInside(P(0, 0)))
     End Sub
 
     ''' <summary>Fault 3 with the other shape tests.</summary>

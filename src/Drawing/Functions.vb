@@ -947,10 +947,10 @@ Public Module Functions
 
         'Horizontal line
         If ApproxEquals(dAngle, 0.0, anglePrecision) OrElse ApproxEquals(dAngle, Math.PI, anglePrecision) Then
-            ' For a near-horizontal segment, the point's Y is compared with the mean of the
-            ' endpoint Ys, and X must lie within the endpoint range. A failed shortcut does not
-            ' return False; the general test below still runs.
-            If ApproxEquals((pt1.Y + pt2.Y) / 2, pt.Y, precision) AndAlso
+            ' For a near-horizontal segment, the point's Y must lie within precision of both
+            ' endpoint Ys, and X within the endpoint range. A failed shortcut does not return
+            ' False; the general test below still runs.
+            If ApproxEquals(pt1.Y, pt.Y, precision) AndAlso ApproxEquals(pt2.Y, pt.Y, precision) AndAlso
                 pt.X >= System.Math.Min(pt1.X, pt2.X) AndAlso pt.X <= System.Math.Max(pt1.X, pt2.X) Then
                 Return True
             End If
@@ -958,7 +958,7 @@ Public Module Functions
 
         'Vertical line
         If ApproxEquals(dAngle, Math.PI / 2, anglePrecision) OrElse ApproxEquals(dAngle, Math.PI * 1.5, anglePrecision) Then
-            If ApproxEquals((pt1.X + pt2.X) / 2, pt.X, precision) AndAlso
+            If ApproxEquals(pt1.X, pt.X, precision) AndAlso ApproxEquals(pt2.X, pt.X, precision) AndAlso
                 pt.Y >= System.Math.Min(pt1.Y, pt2.Y) AndAlso pt.Y <= System.Math.Max(pt1.Y, pt2.Y) Then
                 Return True
             End If
